@@ -3,6 +3,7 @@ using Microsoft.VisualBasic;
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using IWshRuntimeLibrary;
 using File = System.IO.File;
@@ -32,7 +33,7 @@ public partial class Form1
             case Keys.Escape:
                 {
                     // Escape ends the application at any time, even in the middle of copying.
-                    ProjectData.EndApp();
+                    My.MyProject.EndApp();
                     break;
                 }
         }
@@ -57,21 +58,22 @@ public partial class Form1
         start_flg = 1;
         Message = "";
         // UBound above 0 means at least two processes share this name, so another copy of the
-        // installer is already running.
-        if (Information.UBound(Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)) > 0)
+        // installer is already running. Under Mono another copy is named after the runtime
+        // ("mono-sgen"), as every other Mono program is, so it counts only with this exe loaded.
+        if (Information.UBound(Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)) > 0 || Process.GetProcessesByName("mono-sgen").Any(p => p.Modules.Cast<ProcessModule>().Any(m => m.ModuleName == typeof(Form1).Assembly.ManifestModule.Name)))
         {
             Message = this.Text + "はすでに動作中です。";
             var argButtons = Microsoft.VisualBasic.MsgBoxStyle.Information;
             Interaction.MsgBox(Message, argButtons);
-            ProjectData.EndApp();
+            My.MyProject.EndApp();
             return;
         }
 
         this.Button1.Text = "インストール中";
         this.Button1.Enabled = false;
         object fPath;
-        fPath = new Uri(Application.StartupPath + @"\");
-        fPath = new Uri(@"C:\結晶SIM\");
+        fPath = new Uri(Application.StartupPath + Path.DirectorySeparatorChar);
+        fPath = new Uri(@"C:\結晶SIM");
         if (Directory.Exists(Conversions.ToString(NewLateBinding.LateGet(fPath, null, "LocalPath", new object[] { }, null, null, null))))
         {
             // 以前の「C:\結晶SIM」があるとき
@@ -107,13 +109,13 @@ public partial class Form1
         Directory.CreateDirectory(Conversions.ToString(NewLateBinding.LateGet(fPath, null, "LocalPath", new object[] { }, null, null, null)));
         // Makes sure the source path ends with one separator, whether or not StartupPath already
         // has one, such as a drive root.
-        if (Strings.Right(Application.StartupPath, 1) == @"\")
+        if (Strings.Right(Application.StartupPath, 1) == Path.DirectorySeparatorChar.ToString())
         {
             EXE_Folder = Application.StartupPath;
         }
         else
         {
-            EXE_Folder = Application.StartupPath + @"\";
+            EXE_Folder = Application.StartupPath + Path.DirectorySeparatorChar;
         }
 
         cntfile = Directory.GetFiles(Conversions.ToString(EXE_Folder), "*", System.IO.SearchOption.AllDirectories);
@@ -139,7 +141,7 @@ public partial class Form1
             Message = "コピーを中断しました" + "\r\n";
             var argButtons2 = Microsoft.VisualBasic.MsgBoxStyle.OkOnly;
             Interaction.MsgBox(Message, argButtons2);
-            ProjectData.EndApp();
+            My.MyProject.EndApp();
             return;
         }
         else
@@ -165,7 +167,7 @@ public partial class Form1
         Message = "結晶SIMのインストールが終了しました。";
         var argButtons4 = Microsoft.VisualBasic.MsgBoxStyle.OkOnly;
         Interaction.MsgBox(Message, argButtons4);
-        ProjectData.EndApp();
+        My.MyProject.EndApp();
     }
 
     private void Button2_Click(object sender, EventArgs e)
@@ -175,7 +177,7 @@ public partial class Form1
         // the copy loops check.
         if ((start_flg == 0))
         {
-            ProjectData.EndApp();
+            My.MyProject.EndApp();
             return;
         }
     }
@@ -215,7 +217,7 @@ public partial class Form1
                 return;
             }
             // コピー先ファイルの場所
-            My.MyProject.Forms.Form1.TextBox1.Text = Strings.Mid(f, Strings.InStrRev(f, "\\") + 1);
+            My.MyProject.Forms.Form1.TextBox1.Text = Strings.Mid(f, Strings.InStrRev(f, Path.DirectorySeparatorChar.ToString()) + 1);
             // バイナリファイルは文字化けするので、中身には手をつけずにcopy。
             File.Copy(f, destDirName + System.IO.Path.GetFileName(f), true);
             object cpy_flnm;
