@@ -62,6 +62,11 @@ Partial Public Class Form1
 
     End Sub
 
+    ' Clears the picks and read-outs before a load, as Button2 does.
+    Private Sub Button2_Click_A(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Button2_Click(sender, e)
+    End Sub
+
 
     ''' <summary>
     ''' Only the minimum and maximum per axis matter here, so an empty model (NC = 0) leaves the
@@ -89,24 +94,24 @@ Partial Public Class Form1
             If czmax < XC(i, 3) Then czmax = XC(i, 3)
         Next i
 
-        ' With a negative minimum the offset is the midpoint: min -4 and max 6 give x2 = 1, so the
-        ' points end up spanning -5 to 5.
+        ' The offset is the midpoint: min -4 and max 6 give x2 = 1, so the points end up spanning -5
+        ' to 5.
         If xmax < 0 Then
             x2 = (cxmax + xmax) / 2
         Else
-            x2 = (cxmax - xmax) / 2
+            x2 = (cxmax + xmax) / 2
         End If
 
         If ymax < 0 Then
             y2 = (cymax + ymax) / 2
         Else
-            y2 = (cymax - ymax) / 2
+            y2 = (cymax + ymax) / 2
         End If
 
         If zmax < 0 Then
             z2 = (czmax + zmax) / 2
         Else
-            z2 = (czmax - zmax) / 2
+            z2 = (czmax + zmax) / 2
         End If
 
         ' Every point moves by the same offset, so the shape is kept and only its position
@@ -406,7 +411,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Form1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub Form1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter
 
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
 
@@ -429,12 +434,12 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Form1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub Form1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
 
-        If Strings.Right(Application.StartupPath, 1) = "\" Then
+        If Strings.Right(Application.StartupPath, 1) = IO.Path.DirectorySeparatorChar Then
             ppp = Application.StartupPath + "quartz_path.txt"
         Else
-            ppp = Application.StartupPath + "\" + "quartz_path.txt"
+            ppp = Application.StartupPath + IO.Path.DirectorySeparatorChar + "quartz_path.txt"
         End If
 
 
@@ -458,5 +463,12 @@ Partial Public Class Form1
             BeepB()
         End If
 
+    End Sub
+
+    ' Loads the dropped file as the reload menu does, with its name in the title.
+    Sub LOAD_FILE(ByVal FN As String)
+        FDN = FN
+        Text = "Twin Protocol(" & Mid(FDN, InStrRev(FDN, IO.Path.DirectorySeparatorChar) + 1) & ")"
+        MenuItem3_Click(Me, EventArgs.Empty)
     End Sub
 End Class

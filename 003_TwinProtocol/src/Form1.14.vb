@@ -247,8 +247,8 @@ Partial Public Class Form1
 
             ' The value 999999 is never applied. Scaling below runs only when the squared length
             ' exceeds Xw squared, which a zero length cannot do.
-            If (AG.Item(1) ^ 2 + AG.Item(2) ^ 2) <> 0 Then
-                T111 = Sqrt(Xw ^ 2 / (AG.Item(1) ^ 2 + AG.Item(2) ^ 2)) * 0.8
+            If (AG(1) ^ 2 + AG(2) ^ 2) <> 0 Then
+                T111 = Sqrt(Xw ^ 2 / (AG(1) ^ 2 + AG(2) ^ 2)) * 0.8
             Else
                 T111 = 999999
             End If
@@ -256,24 +256,24 @@ Partial Public Class Form1
 
             Dim T222 As Object
 
-            If (BG.Item(1) ^ 2 + BG.Item(2) ^ 2) <> 0 Then
-                T222 = Sqrt(Xw ^ 2 / (BG.Item(1) ^ 2 + BG.Item(2) ^ 2)) * 0.8
+            If (BG(1) ^ 2 + BG(2) ^ 2) <> 0 Then
+                T222 = Sqrt(Xw ^ 2 / (BG(1) ^ 2 + BG(2) ^ 2)) * 0.8
             Else
                 T222 = 999999
             End If
 
             Dim T333 As Object
 
-            If (CG.Item(1) ^ 2 + CG.Item(2) ^ 2) <> 0 Then
-                T333 = Sqrt(Xw ^ 2 / (CG.Item(1) ^ 2 + CG.Item(2) ^ 2)) * 0.8
+            If (CG(1) ^ 2 + CG(2) ^ 2) <> 0 Then
+                T333 = Sqrt(Xw ^ 2 / (CG(1) ^ 2 + CG(2) ^ 2)) * 0.8
             Else
                 T333 = 999999
             End If
 
             Dim T_DD As Object
 
-            If (KG.Item(1) ^ 2 + KG.Item(2) ^ 2) <> 0 Then
-                T_DD = Sqrt(Xw ^ 2 / (KG.Item(1) ^ 2 + KG.Item(2) ^ 2)) * 0.8
+            If (KG(1) ^ 2 + KG(2) ^ 2) <> 0 Then
+                T_DD = Sqrt(Xw ^ 2 / (KG(1) ^ 2 + KG(2) ^ 2)) * 0.8
             Else
                 T_DD = 999999
             End If
@@ -281,25 +281,25 @@ Partial Public Class Form1
             ' Scaling overwrites AG, BG, CG and KG in place. For example, Xw 200 and AG (300,400)
             ' give T111 0.32, so AG becomes (96,128) with length 160. Later calls leave it
             ' unchanged unless Xw shrinks.
-            If Xw ^ 2 < (AG.Item(1) ^ 2 + AG.Item(2) ^ 2) Then
-                AG.Item(1) = AG.Item(1) * T111
-                AG.Item(2) = AG.Item(2) * T111
+            If Xw ^ 2 < (AG(1) ^ 2 + AG(2) ^ 2) Then
+                AG(1) = AG(1) * T111
+                AG(2) = AG(2) * T111
             End If
 
-            If Xw ^ 2 < (BG.Item(1) ^ 2 + BG.Item(2) ^ 2) Then
-                BG.Item(1) = BG.Item(1) * T222
-                BG.Item(2) = BG.Item(2) * T222
+            If Xw ^ 2 < (BG(1) ^ 2 + BG(2) ^ 2) Then
+                BG(1) = BG(1) * T222
+                BG(2) = BG(2) * T222
             End If
 
-            If Xw ^ 2 < (CG.Item(1) ^ 2 + CG.Item(2) ^ 2) Then
-                CG.Item(1) = CG.Item(1) * T333
-                CG.Item(2) = CG.Item(2) * T333
+            If Xw ^ 2 < (CG(1) ^ 2 + CG(2) ^ 2) Then
+                CG(1) = CG(1) * T333
+                CG(2) = CG(2) * T333
             End If
 
 
-            If Xw ^ 2 < (KG.Item(1) ^ 2 + KG.Item(2) ^ 2) Then
-                KG.Item(1) = KG.Item(1) * T_DD
-                KG.Item(2) = KG.Item(2) * T_DD
+            If Xw ^ 2 < (KG(1) ^ 2 + KG(2) ^ 2) Then
+                KG(1) = KG(1) * T_DD
+                KG(2) = KG(2) * T_DD
             End If
 
 
@@ -314,16 +314,16 @@ Partial Public Class Form1
 
             ST1 = C_X
             ST2 = C_Y
-            ED1 = (C_X + (AG.Item(1) * axi_bunkatu_ratio))
-            ED2 = (C_Y + (AG.Item(2) * axi_bunkatu_ratio))
+            ED1 = (C_X + (AG(1) * axi_bunkatu_ratio))
+            ED2 = (C_Y + (AG(2) * axi_bunkatu_ratio))
 
             Graph2.DrawLine(Pen1, ST1, ST2, ED1, ED2)
 
             '文字列を描画する座標（原点は左上になる）
 
 
-            Point1.X = C_X + (AG.Item(1) * axi_bunkatu_ratio)
-            Point1.Y = C_Y + (AG.Item(2) * axi_bunkatu_ratio)
+            Point1.X = C_X + (AG(1) * axi_bunkatu_ratio)
+            Point1.Y = C_Y + (AG(2) * axi_bunkatu_ratio)
 
             '文字の描画
             Graph2.DrawString("a", MozFont, Brushes.Red, Point1)
@@ -334,14 +334,14 @@ Partial Public Class Form1
 
             ST1 = C_X
             ST2 = C_Y
-            ED1 = (C_X - (AG.Item(1) * axi_bunkatu_ratio))
-            ED2 = (C_Y - (AG.Item(2) * axi_bunkatu_ratio))
+            ED1 = (C_X - (AG(1) * axi_bunkatu_ratio))
+            ED2 = (C_Y - (AG(2) * axi_bunkatu_ratio))
 
             Graph2.DrawLine(Pen1, ST1, ST2, ED1, ED2)
 
             '文字列を描画する座標（原点は左上になる）
-            Point1.X = C_X - (AG.Item(1) * axi_bunkatu_ratio)
-            Point1.Y = C_Y - (AG.Item(2) * axi_bunkatu_ratio)
+            Point1.X = C_X - (AG(1) * axi_bunkatu_ratio)
+            Point1.Y = C_Y - (AG(2) * axi_bunkatu_ratio)
 
             '文字の描画
             Graph2.DrawString("-a", MozFont, Brushes.Red, Point1)
@@ -350,13 +350,13 @@ Partial Public Class Form1
             Pen2.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
             ST1 = C_X
             ST2 = C_Y
-            ED1 = (C_X + (BG.Item(1) * axi_bunkatu_ratio))
-            ED2 = (C_Y + (BG.Item(2) * axi_bunkatu_ratio))
+            ED1 = (C_X + (BG(1) * axi_bunkatu_ratio))
+            ED2 = (C_Y + (BG(2) * axi_bunkatu_ratio))
             Graph2.DrawLine(Pen2, ST1, ST2, ED1, ED2)
 
             '文字列を描画する座標（原点は左上になる）
-            Point1.X = C_X + (BG.Item(1) * axi_bunkatu_ratio)
-            Point1.Y = C_Y + (BG.Item(2) * axi_bunkatu_ratio)
+            Point1.X = C_X + (BG(1) * axi_bunkatu_ratio)
+            Point1.Y = C_Y + (BG(2) * axi_bunkatu_ratio)
 
             '文字の描画
             Graph2.DrawString("b", MozFont, Brushes.Magenta, Point1)
@@ -364,13 +364,13 @@ Partial Public Class Form1
             Pen2.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
             ST1 = C_X
             ST2 = C_Y
-            ED1 = (C_X - (BG.Item(1) * axi_bunkatu_ratio))
-            ED2 = (C_Y - (BG.Item(2) * axi_bunkatu_ratio))
+            ED1 = (C_X - (BG(1) * axi_bunkatu_ratio))
+            ED2 = (C_Y - (BG(2) * axi_bunkatu_ratio))
             Graph2.DrawLine(Pen2, ST1, ST2, ED1, ED2)
 
             '文字列を描画する座標（原点は左上になる）
-            Point1.X = C_X - (BG.Item(1) * axi_bunkatu_ratio)
-            Point1.Y = C_Y - (BG.Item(2) * axi_bunkatu_ratio)
+            Point1.X = C_X - (BG(1) * axi_bunkatu_ratio)
+            Point1.Y = C_Y - (BG(2) * axi_bunkatu_ratio)
 
             '文字の描画
             Graph2.DrawString("-b", MozFont, Brushes.Magenta, Point1)
@@ -379,13 +379,13 @@ Partial Public Class Form1
             Pen3.DashStyle = System.Drawing.Drawing2D.DashStyle.Solid
             ST1 = C_X
             ST2 = C_Y
-            ED1 = (C_X + (CG.Item(1) * axi_bunkatu_ratio))
-            ED2 = (C_Y + (CG.Item(2) * axi_bunkatu_ratio))
+            ED1 = (C_X + (CG(1) * axi_bunkatu_ratio))
+            ED2 = (C_Y + (CG(2) * axi_bunkatu_ratio))
             Graph2.DrawLine(Pen3, ST1, ST2, ED1, ED2)
 
             '文字列を描画する座標（原点は左上になる）
-            Point1.X = C_X + (CG.Item(1) * axi_bunkatu_ratio)
-            Point1.Y = C_Y + (CG.Item(2) * axi_bunkatu_ratio)
+            Point1.X = C_X + (CG(1) * axi_bunkatu_ratio)
+            Point1.Y = C_Y + (CG(2) * axi_bunkatu_ratio)
 
             '文字の描画
             Graph2.DrawString("c", MozFont, Brushes.Brown, Point1)
@@ -393,13 +393,13 @@ Partial Public Class Form1
             Pen3.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
             ST1 = C_X
             ST2 = C_Y
-            ED1 = (C_X - (CG.Item(1) * axi_bunkatu_ratio))
-            ED2 = (C_Y - (CG.Item(2) * axi_bunkatu_ratio))
+            ED1 = (C_X - (CG(1) * axi_bunkatu_ratio))
+            ED2 = (C_Y - (CG(2) * axi_bunkatu_ratio))
             Graph2.DrawLine(Pen3, ST1, ST2, ED1, ED2)
 
             '文字列を描画する座標（原点は左上になる）
-            Point1.X = C_X - (CG.Item(1) * axi_bunkatu_ratio)
-            Point1.Y = C_Y - (CG.Item(2) * axi_bunkatu_ratio)
+            Point1.X = C_X - (CG(1) * axi_bunkatu_ratio)
+            Point1.Y = C_Y - (CG(2) * axi_bunkatu_ratio)
 
             '文字の描画
             Graph2.DrawString("-c", MozFont, Brushes.Brown, Point1)

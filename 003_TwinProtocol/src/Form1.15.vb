@@ -153,6 +153,7 @@ Partial Public Class Form1
         ' M starts far above any screen distance. If no polygon has H2(I,3) < 0, N stays 0 and
         ' node 0 is shown.
         Dim I1 : Dim I2 : Dim M As Object = 999999 : Dim N As Object = 0
+        Dim I, J As Integer
         For I = 1 To NP
             If H2(I, 3) < 0 Then
                 For J = 1 To 3
@@ -204,15 +205,15 @@ Partial Public Class Form1
             ' The text box holds the node number, which is used again to index SXC.
             I1 = CInt(SXC(TextBox2.Text, 1)) : I2 = CInt(SXC(TextBox2.Text, 2))
             ' The 10 by 10 box is offset by 5 so the circle is centred on the node.
-            g.DrawEllipse(RedPen, C_X + I1 - 5, C_Y + I2 - 5, 10, 10)
+            g.DrawEllipse(RedPen, C_X + I1 - 5, C_Y + I2 - 5, 10!, 10)
         End If
         If Not (TextBox3.Text = "") Then
             I1 = CInt(SXC(TextBox3.Text, 1)) : I2 = CInt(SXC(TextBox3.Text, 2))
-            g.DrawEllipse(RedPen, C_X + I1 - 5, C_Y + I2 - 5, 10, 10)
+            g.DrawEllipse(RedPen, C_X + I1 - 5, C_Y + I2 - 5, 10!, 10)
         End If
         If Not (TextBox4.Text = "") Then
             I1 = CInt(SXC(TextBox4.Text, 1)) : I2 = CInt(SXC(TextBox4.Text, 2))
-            g.DrawEllipse(RedPen, C_X + I1 - 5, C_Y + I2 - 5, 10, 10)
+            g.DrawEllipse(RedPen, C_X + I1 - 5, C_Y + I2 - 5, 10!, 10)
         End If
 
         RedPen.Dispose()

@@ -6,6 +6,8 @@ Partial Public Class Form1
     ''' after both get the same normalisation, and lists them in TextBox5.
     ''' </summary>
     Public Sub NPSearch()
+        Dim Xs1, Ys1, Zs1, Xs2, Ys2, Zs2, X12, Y12, Z12, VX, VY, VZ, VVE, DXC, DXC9, r As Double
+        Dim XBL, L, LB, M, MB, NPK, NPI As Integer
         X1 = XC(CInt(TextBox2.Text), 1)
         Y1 = XC(CInt(TextBox2.Text), 2)
         Z1 = XC(CInt(TextBox2.Text), 3)

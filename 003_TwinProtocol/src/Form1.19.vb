@@ -59,6 +59,7 @@ Partial Public Class Form1
             Dim z As Object
             y = (SXC_R(i, 2) * r0 + SXC_R(i, 3) * H2(j, 3)) / r '#sa'
             z = (-SXC_R(i, 2) * H2(j, 3) + SXC_R(i, 3) * r0) / r  'sxxa'
+            XC(i, 1) = SXC_R(i, 1)
             XC(i, 2) = y 'ra'' 
             XC(i, 3) = z
          Next

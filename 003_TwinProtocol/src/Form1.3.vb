@@ -47,7 +47,7 @@ Partial Public Class Form1
         '   ñ@ê¸ÇÃéZèo
         '********************************************************
         For face = 1 To NP
-            lineNo = NOL(NP, 1)      '2003.09.20ïœçXÅ@-> NOL(f, 1)
+            lineNo = NOL(face, 1)      '2003.09.20ïœçXÅ@-> NOL(f, 1)
             p1 = L1(lineNo)
             p2 = L2(lineNo)
             x1 = SXC(p1, 1)
@@ -57,7 +57,7 @@ Partial Public Class Form1
             y2 = SXC(p2, 2)
             z2 = SXC(p2, 3)
             For edge = 2 To 3
-                lineNo = NOL(NP, edge)      '2003.09.20ïœçXÅ@-> NOL(f, g)
+                lineNo = NOL(face, edge)      '2003.09.20ïœçXÅ@-> NOL(f, g)
                 p3 = L1(lineNo)
                 p4 = L2(lineNo)
                 x3 = SXC(p3, 1)

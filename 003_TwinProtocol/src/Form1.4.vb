@@ -13,10 +13,10 @@ Partial Public Class Form1
 
         Dim FPN
 
-        If (Strings.Right(Application.StartupPath, 1)) = "\" Then
+        If (Strings.Right(Application.StartupPath, 1)) = IO.Path.DirectorySeparatorChar Then
             FPN = Application.StartupPath
         Else
-            FPN = Application.StartupPath & "\"
+            FPN = Application.StartupPath & IO.Path.DirectorySeparatorChar
         End If
 
         ppp = FPN + "quartz_path_stl.txt"
@@ -40,7 +40,7 @@ Partial Public Class Form1
             Sfd.InitialDirectory = Path01
 
 
-            Dim Ps1 As Object = InStrRev(Path01, "\")
+            Dim Ps1 As Object = InStrRev(Path01, IO.Path.DirectorySeparatorChar)
             Dim FN As Object = Mid(Path01, Ps1 + 1)
 
             Sfd.FileName = FN
@@ -68,7 +68,7 @@ Partial Public Class Form1
             End If
             FDN = Ret
 
-            Dim Ps1 As Object = InStrRev(FDN, "\")
+            Dim Ps1 As Object = InStrRev(FDN, IO.Path.DirectorySeparatorChar)
             Text = "Twin Protocol(" & Mid(FDN, Ps1 + 1) & ")"
 
             ' The trailing backslash is kept, so the saved value is a folder.
@@ -269,7 +269,7 @@ Partial Public Class Form1
             rr = 20 / MaxX
 
             Dim Ob As StreamWriter = New StreamWriter(Ret, False, System.Text.Encoding.GetEncoding(932))
-            Ps1 = InStrRev(Ret, "\")
+            Ps1 = InStrRev(Ret, IO.Path.DirectorySeparatorChar)
 
             Ob.Write("solid stl data" & vbCrLf)
 

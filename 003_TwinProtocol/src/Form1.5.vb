@@ -31,7 +31,7 @@ Partial Public Class Form1
 		If STL_SIZE <= 0 Then Exit Sub
 		
         FPP = ""
-        If Microsoft.VisualBasic.Right(System.Windows.Forms.Application.StartupPath, 1) = "\" Then PTH = System.Windows.Forms.Application.StartupPath Else PTH = System.Windows.Forms.Application.StartupPath & "\"
+        If Microsoft.VisualBasic.Right(System.Windows.Forms.Application.StartupPath, 1) = IO.Path.DirectorySeparatorChar Then PTH = System.Windows.Forms.Application.StartupPath Else PTH = System.Windows.Forms.Application.StartupPath & IO.Path.DirectorySeparatorChar
         ppp = PTH + "quartz_path_stl.txt"
 
         If File.Exists(ppp) Then
@@ -50,7 +50,7 @@ Partial Public Class Form1
         Else
             ok.InitialDirectory = GYO
             ' The stored path ends in a backslash, so ff is usually empty.
-            i = InStrRev(GYO, "\")
+            i = InStrRev(GYO, IO.Path.DirectorySeparatorChar)
             ff = Mid(GYO, i + 1)
             ok.FileName = ff
         End If
@@ -66,7 +66,7 @@ Partial Public Class Form1
         If FPP = "" Then Exit Sub
         If UCase(Microsoft.VisualBasic.Right(FPP, 4)) <> ".STL" Then FPP = FPP & ".stl"
         FDN = FPP
-        i = InStrRev(FDN, "\")
+        i = InStrRev(FDN, IO.Path.DirectorySeparatorChar)
         Me.Text = "Twin Protocol(" & Mid(FDN, i + 1) & ")"
         ' GYO keeps the folder up to and including the last backslash, for the next dialog.
         GYO = Microsoft.VisualBasic.Left(FDN, i)
@@ -140,7 +140,7 @@ Partial Public Class Form1
 		me1 = STL_SIZE / qx
 		
         o1 = New StreamWriter(FPP, False, System.Text.Encoding.GetEncoding(932))
-        i = InStrRev(FPP, "\")
+        i = InStrRev(FPP, IO.Path.DirectorySeparatorChar)
         o1.Write("solid stl data" & vbCrLf)
 		For ii = 1 To NP '三角形単位でループ
     		System.Windows.Forms.Application.DoEvents()

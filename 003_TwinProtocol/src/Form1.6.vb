@@ -18,10 +18,10 @@ Partial Public Class Form1
         FDN = ""
         ' Adds a trailing backslash only when it is missing, so the file name can be appended
         ' directly.
-        If Microsoft.VisualBasic.Right(Application.StartupPath, 1) = "\" Then
+        If Microsoft.VisualBasic.Right(Application.StartupPath, 1) = IO.Path.DirectorySeparatorChar Then
             z = Application.StartupPath
         Else
-            z = Application.StartupPath + "\"
+            z = Application.StartupPath + IO.Path.DirectorySeparatorChar
         End If
         'ファイル名は'Quartz_path_stl.txt
         ppp = z + "quartz_path_stl.txt"
@@ -38,7 +38,7 @@ Partial Public Class Form1
             SFD1.InitialDirectory = z
         Else
             SFD1.InitialDirectory = Tmp_Path
-            i_Renamed = InStrRev(Tmp_Path, "\")
+            i_Renamed = InStrRev(Tmp_Path, IO.Path.DirectorySeparatorChar)
             FN = Mid(Tmp_Path, i_Renamed + 1)
             SFD1.FileName = FN
         End If
@@ -62,7 +62,7 @@ Partial Public Class Form1
             ' The extension check ignores case, so "a.STL" is kept and "a" becomes "a.stl".
             If UCase(Microsoft.VisualBasic.Right(FDN, 4)) <> ".STL" Then FDN = FDN + ".stl"
 
-            i_Renamed = InStrRev(FDN, "\")
+            i_Renamed = InStrRev(FDN, IO.Path.DirectorySeparatorChar)
             Text = "Twin Protocol(" + Mid(FDN, i_Renamed + 1) + ")"
 
             Tmp_Path = Microsoft.VisualBasic.Left(FDN, i_Renamed)
@@ -181,7 +181,7 @@ Partial Public Class Form1
             ' gives 0.1, so a normal of length 100 is written as length 10.
             Rate = 20 / STL_MAX_Max
             Wr = New StreamWriter(FDN, False, System.Text.Encoding.GetEncoding(932))
-            i_Renamed = InStrRev(FDN, "\")
+            i_Renamed = InStrRev(FDN, IO.Path.DirectorySeparatorChar)
             Wr.Write("solid stl data" + vbCrLf)
             For i_Renamed = 1 To NP
                 ' Keeps the form responsive and shows progress during long exports.
