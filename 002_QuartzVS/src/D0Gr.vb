@@ -16,7 +16,7 @@ Public Class D0Gr
         FORM5_VISIBLE = 1
         FORM5_1ST = 1
         ' TWIN is cleared while this form is open and restored from BACKUP_TWIN on close.
-        BACKUP_TWIN = TWIN
+        If FORM5_RELOAD = 0 Or TWIN <> 0 Then BACKUP_TWIN = TWIN
         If TWIN Then TWIN = 0
         If KAN3_EXIST = 0 Then KAN3 = New QuartzVS.Graphic
         KAN3.Show()
@@ -318,6 +318,7 @@ Public Class D0Gr
         ' A return of 0 counts as a successful load. FORM5_RELOAD = 1 makes the reload keep the
         ' saved view modes.
         If KAN1.SUB_LOAD_DATA(1) = 0 Then
+            VMODE_3D = 11 : VMODE_2D = 6 'GetCD_CALC(0) が初期化したＤ0/Ｇｒ動作のグラフ状態に戻す
             KAN1.SUB_RECIP()
             KAN1.SUB_INF_PLANE(1)
             FORM5_RELOAD = 1

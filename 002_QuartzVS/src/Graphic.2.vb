@@ -42,7 +42,7 @@ Partial Public Class Graphic
 		If s_flg = 0 Then
 
 			'結晶ファイル名 表示
-			spos = InStrRev(CD_fname, "\")
+			spos = InStrRev(CD_fname, IO.Path.DirectorySeparatorChar)
 			If spos > 0 Then
 				sn = Trim(Mid(CD_fname, spos + 1))
 			End If

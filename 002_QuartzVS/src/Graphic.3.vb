@@ -305,7 +305,9 @@ Partial Public Class Graphic
             C_X = PictureBox1.Width / 2
             C_Y = PictureBox1.Height / 2
             If GIF_SW = 0 Then
-                SUB_DRAW(PictureBox1.CreateGraphics())
+                MyGraphics = PictureBox1.CreateGraphics()
+                SUB_DRAW(MyGraphics)
+                MyGraphics.Dispose()
             Else
 
                 ' A new bitmap starts out transparent. The white fill gives the saved GIF a white

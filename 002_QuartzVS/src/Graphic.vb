@@ -209,6 +209,15 @@ Partial Public Class Graphic
 
     End Sub
 
+    ''' <summary>
+    ''' The drawing routines repaint the form, then draw on PictureBox1 through CreateGraphics. The
+    ''' picture box is painted here too, so that its repaint cannot come after the drawing.
+    ''' </summary>
+    Public Overrides Sub Refresh()
+        MyBase.Refresh()
+        PictureBox1.Update()
+    End Sub
+
     Public Sub Form3_stop()
 
         STP = ""

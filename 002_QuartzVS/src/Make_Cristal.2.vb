@@ -75,8 +75,10 @@ Partial Public Class Make_Cristal
 
         ' The arguments are DAO's Options (False, so not exclusive), ReadOnly (True) and Connect,
         ' which carries the password. The .mdb must sit in the startup folder, and nothing can be
-        ' written through DBSg.
-        DBSg = DBEg.OpenDatabase(Application.StartupPath & "\" & "QuartzDB_直方" & ".mdb", False, True, ";" & "Pwd=" & strDBP)
+        ' written through DBSg. Esc releases the engine (DBEg = Nothing), so a new one is made here
+        ' when the editor opens again.
+        If DBEg Is Nothing Then DBEg = New DBEngineClass
+        DBSg = DBEg.OpenDatabase(Application.StartupPath & IO.Path.DirectorySeparatorChar & "QuartzDB_直方" & ".mdb", False, True, ";" & "Pwd=" & strDBP)
 
         FORM8_VISIBLE = 1
         FORM8_LOAD = 1

@@ -3,17 +3,6 @@ Option Explicit On
 Partial Public Class Make_Cristal
 	Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' With Option Strict Off the entries are stored as boxed Integers, so any arithmetic on them
-    ''' is late bound.
-    ''' </summary>
-    Private WY As Object(,)
-    ''' <summary>
-    ''' The arrays must be allocated before any of these routines runs. The first dimension has to
-    ''' reach the highest slot a routine writes (16 for SYMMETRY_OP_15) and the second has to reach
-    ''' 3, or the first assignment throws.
-    ''' </summary>
-    Private WZ As Object(,)
 
     '---------------------------------------------------------------------------------
     'SYMMETRY_OP_114

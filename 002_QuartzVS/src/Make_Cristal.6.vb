@@ -218,6 +218,728 @@ Partial Public Class Make_Cristal
 
     End Sub
 
+    'SYMMETRY_OP_1  1
+    Public Sub SYMMETRY_OP_1()
+
+        ' Class 1 has only the identity, operation 1, so nothing is written here.
+    End Sub
+
+    'SYMMETRY_OP_2  -1
+    Public Sub SYMMETRY_OP_2()
+
+        ' Inversion: (h,k,l) maps to (-h,-k,-l).
+        WX(2, 1) = -1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
+
+    End Sub
+
+    'SYMMETRY_OP_3  2
+    Public Sub SYMMETRY_OP_3()
+
+        ' Twofold rotation about b, the unique axis (alpha = gamma = 90): (h,k,l) maps to (-h,k,-l).
+        WX(2, 1) = -1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = 1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
+
+    End Sub
+
+    'SYMMETRY_OP_4  m
+    Public Sub SYMMETRY_OP_4()
+
+        ' Mirror normal to b, the unique axis: (h,k,l) maps to (h,-k,l).
+        WX(2, 1) = 1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
+
+    End Sub
+
+    'SYMMETRY_OP_5  2/m
+    Public Sub SYMMETRY_OP_5()
+
+        ' Twofold about b, the mirror normal to b, and the inversion.
+        WX(2, 1) = -1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = 1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
+
+        WX(3, 1) = 1 : WX(3, 2) = 0 : WX(3, 3) = 0
+        WY(3, 1) = 0 : WY(3, 2) = -1 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = 1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = -1
+
+    End Sub
+
+    'SYMMETRY_OP_6  222
+    Public Sub SYMMETRY_OP_6()
+
+        ' Twofold rotations about c, b and a.
+        WX(2, 1) = -1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
+
+        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
+        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
+
+        WX(4, 1) = 1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = -1
+
+    End Sub
+
+    'SYMMETRY_OP_7  mm2
+    Public Sub SYMMETRY_OP_7()
+
+        ' Twofold about c, then the mirrors normal to a and to b.
+        WX(2, 1) = -1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
+
+        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
+        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = 1
+
+        WX(4, 1) = 1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+    End Sub
+
+    'SYMMETRY_OP_8  mmm
+    Public Sub SYMMETRY_OP_8()
+
+        ' Operations 2 to 4 are the twofolds of 222; 5 is the inversion and 6 to 8 are the
+        ' mirrors normal to c, b and a.
+        WX(2, 1) = -1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
+
+        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
+        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
+
+        WX(4, 1) = 1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = -1
+
+        WX(5, 1) = -1 : WX(5, 2) = 0 : WX(5, 3) = 0
+        WY(5, 1) = 0 : WY(5, 2) = -1 : WY(5, 3) = 0
+        WZ(5, 1) = 0 : WZ(5, 2) = 0 : WZ(5, 3) = -1
+
+        WX(6, 1) = 1 : WX(6, 2) = 0 : WX(6, 3) = 0
+        WY(6, 1) = 0 : WY(6, 2) = 1 : WY(6, 3) = 0
+        WZ(6, 1) = 0 : WZ(6, 2) = 0 : WZ(6, 3) = -1
+
+        WX(7, 1) = 1 : WX(7, 2) = 0 : WX(7, 3) = 0
+        WY(7, 1) = 0 : WY(7, 2) = -1 : WY(7, 3) = 0
+        WZ(7, 1) = 0 : WZ(7, 2) = 0 : WZ(7, 3) = 1
+
+        WX(8, 1) = -1 : WX(8, 2) = 0 : WX(8, 3) = 0
+        WY(8, 1) = 0 : WY(8, 2) = 1 : WY(8, 3) = 0
+        WZ(8, 1) = 0 : WZ(8, 2) = 0 : WZ(8, 3) = 1
+
+    End Sub
+
+    'SYMMETRY_OP_9  4
+    Public Sub SYMMETRY_OP_9()
+
+        ' Fourfold rotation about c: (h,k,l) maps to (-k,h,l); 3 is its inverse and 4 its square.
+        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
+        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
+
+        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
+        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = 1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+    End Sub
+
+    'SYMMETRY_OP_10  -4
+    Public Sub SYMMETRY_OP_10()
+
+        ' Fourfold rotoinversion: (h,k,l) maps to (-k,h,-l); 3 is its inverse and 4 its square.
+        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
+        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
+
+        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
+        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+    End Sub
+
+    'SYMMETRY_OP_11  4/m
+    Public Sub SYMMETRY_OP_11()
+
+        ' Operations 2 to 4 are those of class 4; 5 to 8 are 1 to 4 combined with the inversion.
+        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
+        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
+
+        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
+        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = 1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+        WX(5, 1) = -1 : WX(5, 2) = 0 : WX(5, 3) = 0
+        WY(5, 1) = 0 : WY(5, 2) = -1 : WY(5, 3) = 0
+        WZ(5, 1) = 0 : WZ(5, 2) = 0 : WZ(5, 3) = -1
+
+        WX(6, 1) = 1 : WX(6, 2) = 0 : WX(6, 3) = 0
+        WY(6, 1) = 0 : WY(6, 2) = 1 : WY(6, 3) = 0
+        WZ(6, 1) = 0 : WZ(6, 2) = 0 : WZ(6, 3) = -1
+
+        WX(7, 1) = 0 : WX(7, 2) = 1 : WX(7, 3) = 0
+        WY(7, 1) = -1 : WY(7, 2) = 0 : WY(7, 3) = 0
+        WZ(7, 1) = 0 : WZ(7, 2) = 0 : WZ(7, 3) = -1
+
+        WX(8, 1) = 0 : WX(8, 2) = -1 : WX(8, 3) = 0
+        WY(8, 1) = 1 : WY(8, 2) = 0 : WY(8, 3) = 0
+        WZ(8, 1) = 0 : WZ(8, 2) = 0 : WZ(8, 3) = -1
+
+    End Sub
+
+    'SYMMETRY_OP_12  422
+    Public Sub SYMMETRY_OP_12()
+
+        ' The fourfold group of class 4, then twofolds about a, b and the two diagonals.
+        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
+        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
+
+        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
+        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = 1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+        WX(5, 1) = 1 : WX(5, 2) = 0 : WX(5, 3) = 0
+        WY(5, 1) = 0 : WY(5, 2) = -1 : WY(5, 3) = 0
+        WZ(5, 1) = 0 : WZ(5, 2) = 0 : WZ(5, 3) = -1
+
+        WX(6, 1) = -1 : WX(6, 2) = 0 : WX(6, 3) = 0
+        WY(6, 1) = 0 : WY(6, 2) = 1 : WY(6, 3) = 0
+        WZ(6, 1) = 0 : WZ(6, 2) = 0 : WZ(6, 3) = -1
+
+        WX(7, 1) = 0 : WX(7, 2) = 1 : WX(7, 3) = 0
+        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
+        WZ(7, 1) = 0 : WZ(7, 2) = 0 : WZ(7, 3) = -1
+
+        WX(8, 1) = 0 : WX(8, 2) = -1 : WX(8, 3) = 0
+        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
+        WZ(8, 1) = 0 : WZ(8, 2) = 0 : WZ(8, 3) = -1
+
+    End Sub
+
+    'SYMMETRY_OP_13  4mm
+    Public Sub SYMMETRY_OP_13()
+
+        ' The fourfold group of class 4, then mirrors normal to a and b and the two diagonal
+        ' mirrors.
+        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
+        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
+
+        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
+        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = 1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+        WX(5, 1) = -1 : WX(5, 2) = 0 : WX(5, 3) = 0
+        WY(5, 1) = 0 : WY(5, 2) = 1 : WY(5, 3) = 0
+        WZ(5, 1) = 0 : WZ(5, 2) = 0 : WZ(5, 3) = 1
+
+        WX(6, 1) = 1 : WX(6, 2) = 0 : WX(6, 3) = 0
+        WY(6, 1) = 0 : WY(6, 2) = -1 : WY(6, 3) = 0
+        WZ(6, 1) = 0 : WZ(6, 2) = 0 : WZ(6, 3) = 1
+
+        WX(7, 1) = 0 : WX(7, 2) = 1 : WX(7, 3) = 0
+        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
+        WZ(7, 1) = 0 : WZ(7, 2) = 0 : WZ(7, 3) = 1
+
+        WX(8, 1) = 0 : WX(8, 2) = -1 : WX(8, 3) = 0
+        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
+        WZ(8, 1) = 0 : WZ(8, 2) = 0 : WZ(8, 3) = 1
+
+    End Sub
+
+    'SYMMETRY_OP_14  -42m
+    Public Sub SYMMETRY_OP_14()
+
+        ' Twofolds on the a and b axes and mirrors through the diagonals; SYMMETRY_OP_114 is the
+        ' setting with the mirrors on the a and b axes.
+        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
+        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
+
+        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
+        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+        WX(5, 1) = 1 : WX(5, 2) = 0 : WX(5, 3) = 0
+        WY(5, 1) = 0 : WY(5, 2) = -1 : WY(5, 3) = 0
+        WZ(5, 1) = 0 : WZ(5, 2) = 0 : WZ(5, 3) = -1
+
+        WX(6, 1) = -1 : WX(6, 2) = 0 : WX(6, 3) = 0
+        WY(6, 1) = 0 : WY(6, 2) = 1 : WY(6, 3) = 0
+        WZ(6, 1) = 0 : WZ(6, 2) = 0 : WZ(6, 3) = -1
+
+        WX(7, 1) = 0 : WX(7, 2) = 1 : WX(7, 3) = 0
+        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
+        WZ(7, 1) = 0 : WZ(7, 2) = 0 : WZ(7, 3) = 1
+
+        WX(8, 1) = 0 : WX(8, 2) = -1 : WX(8, 3) = 0
+        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
+        WZ(8, 1) = 0 : WZ(8, 2) = 0 : WZ(8, 3) = 1
+
+    End Sub
+
+    'SYMMETRY_OP_28  23
+    Public Sub SYMMETRY_OP_28()
+
+        ' Operations 2 to 4 flip the sign of two indices; 5 to 8 and 9 to 12 repeat the identity and
+        ' those three with the cyclic orders (l,h,k) and (k,l,h).
+        WX(2, 1) = 1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
+
+        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
+        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+        WX(5, 1) = 0 : WX(5, 2) = 0 : WX(5, 3) = 1
+        WY(5, 1) = 1 : WY(5, 2) = 0 : WY(5, 3) = 0
+        WZ(5, 1) = 0 : WZ(5, 2) = 1 : WZ(5, 3) = 0
+
+        WX(6, 1) = 0 : WX(6, 2) = 0 : WX(6, 3) = 1
+        WY(6, 1) = -1 : WY(6, 2) = 0 : WY(6, 3) = 0
+        WZ(6, 1) = 0 : WZ(6, 2) = -1 : WZ(6, 3) = 0
+
+        WX(7, 1) = 0 : WX(7, 2) = 0 : WX(7, 3) = -1
+        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
+        WZ(7, 1) = 0 : WZ(7, 2) = -1 : WZ(7, 3) = 0
+
+        WX(8, 1) = 0 : WX(8, 2) = 0 : WX(8, 3) = -1
+        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
+        WZ(8, 1) = 0 : WZ(8, 2) = 1 : WZ(8, 3) = 0
+
+        WX(9, 1) = 0 : WX(9, 2) = 1 : WX(9, 3) = 0
+        WY(9, 1) = 0 : WY(9, 2) = 0 : WY(9, 3) = 1
+        WZ(9, 1) = 1 : WZ(9, 2) = 0 : WZ(9, 3) = 0
+
+        WX(10, 1) = 0 : WX(10, 2) = 1 : WX(10, 3) = 0
+        WY(10, 1) = 0 : WY(10, 2) = 0 : WY(10, 3) = -1
+        WZ(10, 1) = -1 : WZ(10, 2) = 0 : WZ(10, 3) = 0
+
+        WX(11, 1) = 0 : WX(11, 2) = -1 : WX(11, 3) = 0
+        WY(11, 1) = 0 : WY(11, 2) = 0 : WY(11, 3) = 1
+        WZ(11, 1) = -1 : WZ(11, 2) = 0 : WZ(11, 3) = 0
+
+        WX(12, 1) = 0 : WX(12, 2) = -1 : WX(12, 3) = 0
+        WY(12, 1) = 0 : WY(12, 2) = 0 : WY(12, 3) = -1
+        WZ(12, 1) = 1 : WZ(12, 2) = 0 : WZ(12, 3) = 0
+
+    End Sub
+
+    'SYMMETRY_OP_29  m3
+    Public Sub SYMMETRY_OP_29()
+
+        ' Operations 2 to 12 are those of class 23; 13 to 24 are 1 to 12 with every sign reversed
+        ' (13 is the inversion).
+        WX(2, 1) = 1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
+
+        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
+        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+        WX(5, 1) = 0 : WX(5, 2) = 0 : WX(5, 3) = 1
+        WY(5, 1) = 1 : WY(5, 2) = 0 : WY(5, 3) = 0
+        WZ(5, 1) = 0 : WZ(5, 2) = 1 : WZ(5, 3) = 0
+
+        WX(6, 1) = 0 : WX(6, 2) = 0 : WX(6, 3) = 1
+        WY(6, 1) = -1 : WY(6, 2) = 0 : WY(6, 3) = 0
+        WZ(6, 1) = 0 : WZ(6, 2) = -1 : WZ(6, 3) = 0
+
+        WX(7, 1) = 0 : WX(7, 2) = 0 : WX(7, 3) = -1
+        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
+        WZ(7, 1) = 0 : WZ(7, 2) = -1 : WZ(7, 3) = 0
+
+        WX(8, 1) = 0 : WX(8, 2) = 0 : WX(8, 3) = -1
+        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
+        WZ(8, 1) = 0 : WZ(8, 2) = 1 : WZ(8, 3) = 0
+
+        WX(9, 1) = 0 : WX(9, 2) = 1 : WX(9, 3) = 0
+        WY(9, 1) = 0 : WY(9, 2) = 0 : WY(9, 3) = 1
+        WZ(9, 1) = 1 : WZ(9, 2) = 0 : WZ(9, 3) = 0
+
+        WX(10, 1) = 0 : WX(10, 2) = 1 : WX(10, 3) = 0
+        WY(10, 1) = 0 : WY(10, 2) = 0 : WY(10, 3) = -1
+        WZ(10, 1) = -1 : WZ(10, 2) = 0 : WZ(10, 3) = 0
+
+        WX(11, 1) = 0 : WX(11, 2) = -1 : WX(11, 3) = 0
+        WY(11, 1) = 0 : WY(11, 2) = 0 : WY(11, 3) = 1
+        WZ(11, 1) = -1 : WZ(11, 2) = 0 : WZ(11, 3) = 0
+
+        WX(12, 1) = 0 : WX(12, 2) = -1 : WX(12, 3) = 0
+        WY(12, 1) = 0 : WY(12, 2) = 0 : WY(12, 3) = -1
+        WZ(12, 1) = 1 : WZ(12, 2) = 0 : WZ(12, 3) = 0
+
+        WX(13, 1) = -1 : WX(13, 2) = 0 : WX(13, 3) = 0
+        WY(13, 1) = 0 : WY(13, 2) = -1 : WY(13, 3) = 0
+        WZ(13, 1) = 0 : WZ(13, 2) = 0 : WZ(13, 3) = -1
+
+        WX(14, 1) = -1 : WX(14, 2) = 0 : WX(14, 3) = 0
+        WY(14, 1) = 0 : WY(14, 2) = 1 : WY(14, 3) = 0
+        WZ(14, 1) = 0 : WZ(14, 2) = 0 : WZ(14, 3) = 1
+
+        WX(15, 1) = 1 : WX(15, 2) = 0 : WX(15, 3) = 0
+        WY(15, 1) = 0 : WY(15, 2) = -1 : WY(15, 3) = 0
+        WZ(15, 1) = 0 : WZ(15, 2) = 0 : WZ(15, 3) = 1
+
+        WX(16, 1) = 1 : WX(16, 2) = 0 : WX(16, 3) = 0
+        WY(16, 1) = 0 : WY(16, 2) = 1 : WY(16, 3) = 0
+        WZ(16, 1) = 0 : WZ(16, 2) = 0 : WZ(16, 3) = -1
+
+        WX(17, 1) = 0 : WX(17, 2) = 0 : WX(17, 3) = -1
+        WY(17, 1) = -1 : WY(17, 2) = 0 : WY(17, 3) = 0
+        WZ(17, 1) = 0 : WZ(17, 2) = -1 : WZ(17, 3) = 0
+
+        WX(18, 1) = 0 : WX(18, 2) = 0 : WX(18, 3) = -1
+        WY(18, 1) = 1 : WY(18, 2) = 0 : WY(18, 3) = 0
+        WZ(18, 1) = 0 : WZ(18, 2) = 1 : WZ(18, 3) = 0
+
+        WX(19, 1) = 0 : WX(19, 2) = 0 : WX(19, 3) = 1
+        WY(19, 1) = -1 : WY(19, 2) = 0 : WY(19, 3) = 0
+        WZ(19, 1) = 0 : WZ(19, 2) = 1 : WZ(19, 3) = 0
+
+        WX(20, 1) = 0 : WX(20, 2) = 0 : WX(20, 3) = 1
+        WY(20, 1) = 1 : WY(20, 2) = 0 : WY(20, 3) = 0
+        WZ(20, 1) = 0 : WZ(20, 2) = -1 : WZ(20, 3) = 0
+
+        WX(21, 1) = 0 : WX(21, 2) = -1 : WX(21, 3) = 0
+        WY(21, 1) = 0 : WY(21, 2) = 0 : WY(21, 3) = -1
+        WZ(21, 1) = -1 : WZ(21, 2) = 0 : WZ(21, 3) = 0
+
+        WX(22, 1) = 0 : WX(22, 2) = -1 : WX(22, 3) = 0
+        WY(22, 1) = 0 : WY(22, 2) = 0 : WY(22, 3) = 1
+        WZ(22, 1) = 1 : WZ(22, 2) = 0 : WZ(22, 3) = 0
+
+        WX(23, 1) = 0 : WX(23, 2) = 1 : WX(23, 3) = 0
+        WY(23, 1) = 0 : WY(23, 2) = 0 : WY(23, 3) = -1
+        WZ(23, 1) = 1 : WZ(23, 2) = 0 : WZ(23, 3) = 0
+
+        WX(24, 1) = 0 : WX(24, 2) = 1 : WX(24, 3) = 0
+        WY(24, 1) = 0 : WY(24, 2) = 0 : WY(24, 3) = 1
+        WZ(24, 1) = -1 : WZ(24, 2) = 0 : WZ(24, 3) = 0
+
+    End Sub
+
+    'SYMMETRY_OP_30  432
+    Public Sub SYMMETRY_OP_30()
+
+        ' Operations 2 to 12 are those of class 23; 13 to 24 swap two indices and flip one or all three
+        ' signs, the fourfold and twofold rotations about a, b, c and the diagonals.
+        WX(2, 1) = 1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
+
+        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
+        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+        WX(5, 1) = 0 : WX(5, 2) = 0 : WX(5, 3) = 1
+        WY(5, 1) = 1 : WY(5, 2) = 0 : WY(5, 3) = 0
+        WZ(5, 1) = 0 : WZ(5, 2) = 1 : WZ(5, 3) = 0
+
+        WX(6, 1) = 0 : WX(6, 2) = 0 : WX(6, 3) = 1
+        WY(6, 1) = -1 : WY(6, 2) = 0 : WY(6, 3) = 0
+        WZ(6, 1) = 0 : WZ(6, 2) = -1 : WZ(6, 3) = 0
+
+        WX(7, 1) = 0 : WX(7, 2) = 0 : WX(7, 3) = -1
+        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
+        WZ(7, 1) = 0 : WZ(7, 2) = -1 : WZ(7, 3) = 0
+
+        WX(8, 1) = 0 : WX(8, 2) = 0 : WX(8, 3) = -1
+        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
+        WZ(8, 1) = 0 : WZ(8, 2) = 1 : WZ(8, 3) = 0
+
+        WX(9, 1) = 0 : WX(9, 2) = 1 : WX(9, 3) = 0
+        WY(9, 1) = 0 : WY(9, 2) = 0 : WY(9, 3) = 1
+        WZ(9, 1) = 1 : WZ(9, 2) = 0 : WZ(9, 3) = 0
+
+        WX(10, 1) = 0 : WX(10, 2) = 1 : WX(10, 3) = 0
+        WY(10, 1) = 0 : WY(10, 2) = 0 : WY(10, 3) = -1
+        WZ(10, 1) = -1 : WZ(10, 2) = 0 : WZ(10, 3) = 0
+
+        WX(11, 1) = 0 : WX(11, 2) = -1 : WX(11, 3) = 0
+        WY(11, 1) = 0 : WY(11, 2) = 0 : WY(11, 3) = 1
+        WZ(11, 1) = -1 : WZ(11, 2) = 0 : WZ(11, 3) = 0
+
+        WX(12, 1) = 0 : WX(12, 2) = -1 : WX(12, 3) = 0
+        WY(12, 1) = 0 : WY(12, 2) = 0 : WY(12, 3) = -1
+        WZ(12, 1) = 1 : WZ(12, 2) = 0 : WZ(12, 3) = 0
+
+        WX(13, 1) = 0 : WX(13, 2) = -1 : WX(13, 3) = 0
+        WY(13, 1) = -1 : WY(13, 2) = 0 : WY(13, 3) = 0
+        WZ(13, 1) = 0 : WZ(13, 2) = 0 : WZ(13, 3) = -1
+
+        WX(14, 1) = 0 : WX(14, 2) = -1 : WX(14, 3) = 0
+        WY(14, 1) = 1 : WY(14, 2) = 0 : WY(14, 3) = 0
+        WZ(14, 1) = 0 : WZ(14, 2) = 0 : WZ(14, 3) = 1
+
+        WX(15, 1) = 0 : WX(15, 2) = 1 : WX(15, 3) = 0
+        WY(15, 1) = -1 : WY(15, 2) = 0 : WY(15, 3) = 0
+        WZ(15, 1) = 0 : WZ(15, 2) = 0 : WZ(15, 3) = 1
+
+        WX(16, 1) = 0 : WX(16, 2) = 1 : WX(16, 3) = 0
+        WY(16, 1) = 1 : WY(16, 2) = 0 : WY(16, 3) = 0
+        WZ(16, 1) = 0 : WZ(16, 2) = 0 : WZ(16, 3) = -1
+
+        WX(17, 1) = -1 : WX(17, 2) = 0 : WX(17, 3) = 0
+        WY(17, 1) = 0 : WY(17, 2) = 0 : WY(17, 3) = -1
+        WZ(17, 1) = 0 : WZ(17, 2) = -1 : WZ(17, 3) = 0
+
+        WX(18, 1) = -1 : WX(18, 2) = 0 : WX(18, 3) = 0
+        WY(18, 1) = 0 : WY(18, 2) = 0 : WY(18, 3) = 1
+        WZ(18, 1) = 0 : WZ(18, 2) = 1 : WZ(18, 3) = 0
+
+        WX(19, 1) = 1 : WX(19, 2) = 0 : WX(19, 3) = 0
+        WY(19, 1) = 0 : WY(19, 2) = 0 : WY(19, 3) = -1
+        WZ(19, 1) = 0 : WZ(19, 2) = 1 : WZ(19, 3) = 0
+
+        WX(20, 1) = 1 : WX(20, 2) = 0 : WX(20, 3) = 0
+        WY(20, 1) = 0 : WY(20, 2) = 0 : WY(20, 3) = 1
+        WZ(20, 1) = 0 : WZ(20, 2) = -1 : WZ(20, 3) = 0
+
+        WX(21, 1) = 0 : WX(21, 2) = 0 : WX(21, 3) = -1
+        WY(21, 1) = 0 : WY(21, 2) = -1 : WY(21, 3) = 0
+        WZ(21, 1) = -1 : WZ(21, 2) = 0 : WZ(21, 3) = 0
+
+        WX(22, 1) = 0 : WX(22, 2) = 0 : WX(22, 3) = -1
+        WY(22, 1) = 0 : WY(22, 2) = 1 : WY(22, 3) = 0
+        WZ(22, 1) = 1 : WZ(22, 2) = 0 : WZ(22, 3) = 0
+
+        WX(23, 1) = 0 : WX(23, 2) = 0 : WX(23, 3) = 1
+        WY(23, 1) = 0 : WY(23, 2) = -1 : WY(23, 3) = 0
+        WZ(23, 1) = 1 : WZ(23, 2) = 0 : WZ(23, 3) = 0
+
+        WX(24, 1) = 0 : WX(24, 2) = 0 : WX(24, 3) = 1
+        WY(24, 1) = 0 : WY(24, 2) = 1 : WY(24, 3) = 0
+        WZ(24, 1) = -1 : WZ(24, 2) = 0 : WZ(24, 3) = 0
+
+    End Sub
+
+    'SYMMETRY_OP_31  -43m
+    Public Sub SYMMETRY_OP_31()
+
+        ' Operations 2 to 12 are those of class 23; 13 to 24 swap two indices and flip none or two
+        ' signs, the diagonal mirrors and the fourfold rotoinversions.
+        WX(2, 1) = 1 : WX(2, 2) = 0 : WX(2, 3) = 0
+        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
+        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
+
+        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
+        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
+        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
+
+        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
+        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
+        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+
+        WX(5, 1) = 0 : WX(5, 2) = 0 : WX(5, 3) = 1
+        WY(5, 1) = 1 : WY(5, 2) = 0 : WY(5, 3) = 0
+        WZ(5, 1) = 0 : WZ(5, 2) = 1 : WZ(5, 3) = 0
+
+        WX(6, 1) = 0 : WX(6, 2) = 0 : WX(6, 3) = 1
+        WY(6, 1) = -1 : WY(6, 2) = 0 : WY(6, 3) = 0
+        WZ(6, 1) = 0 : WZ(6, 2) = -1 : WZ(6, 3) = 0
+
+        WX(7, 1) = 0 : WX(7, 2) = 0 : WX(7, 3) = -1
+        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
+        WZ(7, 1) = 0 : WZ(7, 2) = -1 : WZ(7, 3) = 0
+
+        WX(8, 1) = 0 : WX(8, 2) = 0 : WX(8, 3) = -1
+        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
+        WZ(8, 1) = 0 : WZ(8, 2) = 1 : WZ(8, 3) = 0
+
+        WX(9, 1) = 0 : WX(9, 2) = 1 : WX(9, 3) = 0
+        WY(9, 1) = 0 : WY(9, 2) = 0 : WY(9, 3) = 1
+        WZ(9, 1) = 1 : WZ(9, 2) = 0 : WZ(9, 3) = 0
+
+        WX(10, 1) = 0 : WX(10, 2) = 1 : WX(10, 3) = 0
+        WY(10, 1) = 0 : WY(10, 2) = 0 : WY(10, 3) = -1
+        WZ(10, 1) = -1 : WZ(10, 2) = 0 : WZ(10, 3) = 0
+
+        WX(11, 1) = 0 : WX(11, 2) = -1 : WX(11, 3) = 0
+        WY(11, 1) = 0 : WY(11, 2) = 0 : WY(11, 3) = 1
+        WZ(11, 1) = -1 : WZ(11, 2) = 0 : WZ(11, 3) = 0
+
+        WX(12, 1) = 0 : WX(12, 2) = -1 : WX(12, 3) = 0
+        WY(12, 1) = 0 : WY(12, 2) = 0 : WY(12, 3) = -1
+        WZ(12, 1) = 1 : WZ(12, 2) = 0 : WZ(12, 3) = 0
+
+        WX(13, 1) = 0 : WX(13, 2) = 1 : WX(13, 3) = 0
+        WY(13, 1) = 1 : WY(13, 2) = 0 : WY(13, 3) = 0
+        WZ(13, 1) = 0 : WZ(13, 2) = 0 : WZ(13, 3) = 1
+
+        WX(14, 1) = 0 : WX(14, 2) = 1 : WX(14, 3) = 0
+        WY(14, 1) = -1 : WY(14, 2) = 0 : WY(14, 3) = 0
+        WZ(14, 1) = 0 : WZ(14, 2) = 0 : WZ(14, 3) = -1
+
+        WX(15, 1) = 0 : WX(15, 2) = -1 : WX(15, 3) = 0
+        WY(15, 1) = 1 : WY(15, 2) = 0 : WY(15, 3) = 0
+        WZ(15, 1) = 0 : WZ(15, 2) = 0 : WZ(15, 3) = -1
+
+        WX(16, 1) = 0 : WX(16, 2) = -1 : WX(16, 3) = 0
+        WY(16, 1) = -1 : WY(16, 2) = 0 : WY(16, 3) = 0
+        WZ(16, 1) = 0 : WZ(16, 2) = 0 : WZ(16, 3) = 1
+
+        WX(17, 1) = 1 : WX(17, 2) = 0 : WX(17, 3) = 0
+        WY(17, 1) = 0 : WY(17, 2) = 0 : WY(17, 3) = 1
+        WZ(17, 1) = 0 : WZ(17, 2) = 1 : WZ(17, 3) = 0
+
+        WX(18, 1) = 1 : WX(18, 2) = 0 : WX(18, 3) = 0
+        WY(18, 1) = 0 : WY(18, 2) = 0 : WY(18, 3) = -1
+        WZ(18, 1) = 0 : WZ(18, 2) = -1 : WZ(18, 3) = 0
+
+        WX(19, 1) = -1 : WX(19, 2) = 0 : WX(19, 3) = 0
+        WY(19, 1) = 0 : WY(19, 2) = 0 : WY(19, 3) = 1
+        WZ(19, 1) = 0 : WZ(19, 2) = -1 : WZ(19, 3) = 0
+
+        WX(20, 1) = -1 : WX(20, 2) = 0 : WX(20, 3) = 0
+        WY(20, 1) = 0 : WY(20, 2) = 0 : WY(20, 3) = -1
+        WZ(20, 1) = 0 : WZ(20, 2) = 1 : WZ(20, 3) = 0
+
+        WX(21, 1) = 0 : WX(21, 2) = 0 : WX(21, 3) = 1
+        WY(21, 1) = 0 : WY(21, 2) = 1 : WY(21, 3) = 0
+        WZ(21, 1) = 1 : WZ(21, 2) = 0 : WZ(21, 3) = 0
+
+        WX(22, 1) = 0 : WX(22, 2) = 0 : WX(22, 3) = 1
+        WY(22, 1) = 0 : WY(22, 2) = -1 : WY(22, 3) = 0
+        WZ(22, 1) = -1 : WZ(22, 2) = 0 : WZ(22, 3) = 0
+
+        WX(23, 1) = 0 : WX(23, 2) = 0 : WX(23, 3) = -1
+        WY(23, 1) = 0 : WY(23, 2) = 1 : WY(23, 3) = 0
+        WZ(23, 1) = -1 : WZ(23, 2) = 0 : WZ(23, 3) = 0
+
+        WX(24, 1) = 0 : WX(24, 2) = 0 : WX(24, 3) = -1
+        WY(24, 1) = 0 : WY(24, 2) = -1 : WY(24, 3) = 0
+        WZ(24, 1) = 1 : WZ(24, 2) = 0 : WZ(24, 3) = 0
+
+    End Sub
+
+    ''' <summary>
+    ''' Generates the faces of the form {IH1 IH2 IH3} for the class in CLASS_F8 and records each new
+    ''' one through TR. A True sw (個別名称) numbers the names. Operation 1 is the identity; the
+    ''' SYMMETRY_OP_n table of the class fills operations 2 to N_OP.
+    ''' </summary>
+    Public Sub SYMMETRY_OP(ByVal sw As Boolean)
+        '  対称操作による面生成
+        Dim i As Integer, j As Integer, N_OP As Integer
+
+        WX(1, 1) = 1 : WX(1, 2) = 0 : WX(1, 3) = 0
+        WY(1, 1) = 0 : WY(1, 2) = 1 : WY(1, 3) = 0
+        WZ(1, 1) = 0 : WZ(1, 2) = 0 : WZ(1, 3) = 1
+
+        ' The names are those the class check boxes and the loaded files give; no class gives the
+        ' entered face alone.
+        Select Case CLASS_F8
+            Case "1" : SYMMETRY_OP_1() : N_OP = 1
+            Case "-1" : SYMMETRY_OP_2() : N_OP = 2
+            Case "2" : SYMMETRY_OP_3() : N_OP = 2
+            Case "m" : SYMMETRY_OP_4() : N_OP = 2
+            Case "2/m" : SYMMETRY_OP_5() : N_OP = 4
+            Case "222" : SYMMETRY_OP_6() : N_OP = 4
+            Case "mm2" : SYMMETRY_OP_7() : N_OP = 4
+            Case "mmm" : SYMMETRY_OP_8() : N_OP = 8
+            Case "4" : SYMMETRY_OP_9() : N_OP = 4
+            Case "-4" : SYMMETRY_OP_10() : N_OP = 4
+            Case "4/m" : SYMMETRY_OP_11() : N_OP = 8
+            Case "422" : SYMMETRY_OP_12() : N_OP = 8
+            Case "4mm" : SYMMETRY_OP_13() : N_OP = 8
+            Case "-42m" : SYMMETRY_OP_14() : N_OP = 8
+            Case "-42m  ab軸上に鏡面" : SYMMETRY_OP_114() : N_OP = 8
+            Case "4/mmm" : SYMMETRY_OP_15() : N_OP = 16
+            Case "3" : SYMMETRY_OP_16() : N_OP = 3
+            Case "-3" : SYMMETRY_OP_17() : N_OP = 6
+            Case "32" : SYMMETRY_OP_18() : N_OP = 6
+            Case "32  a1-3軸間に2回軸" : SYMMETRY_OP_118() : N_OP = 6
+            Case "3m", "31m" : SYMMETRY_OP_19() : N_OP = 6
+            Case "3m  a1-3軸間に鏡面", "3m1  a1-3軸間に鏡面" : SYMMETRY_OP_119() : N_OP = 6
+            Case "-3m" : SYMMETRY_OP_20() : N_OP = 12
+            Case "-3m  a1-3軸上に鏡面" : SYMMETRY_OP_120() : N_OP = 12
+            Case "6" : SYMMETRY_OP_21() : N_OP = 6
+            Case "-6" : SYMMETRY_OP_22() : N_OP = 6
+            Case "6/m" : SYMMETRY_OP_23() : N_OP = 12
+            Case "622" : SYMMETRY_OP_24() : N_OP = 12
+            Case "6mm" : SYMMETRY_OP_25() : N_OP = 12
+            Case "-6m2", "-62m" : SYMMETRY_OP_26() : N_OP = 12
+            Case "-6m2  a1-3軸間に2回軸･鏡面" : SYMMETRY_OP_126() : N_OP = 12
+            Case "6/mmm" : SYMMETRY_OP_27() : N_OP = 24
+            Case "23" : SYMMETRY_OP_28() : N_OP = 12
+            Case "m3" : SYMMETRY_OP_29() : N_OP = 24
+            Case "432" : SYMMETRY_OP_30() : N_OP = 24
+            Case "-43m" : SYMMETRY_OP_31() : N_OP = 24
+            Case "m3m" : SYMMETRY_OP_32() : N_OP = 48
+            Case Else : N_OP = 1
+        End Select
+
+        For i = 1 To N_OP
+            IH(1) = WX(i, 1) * IH1 + WX(i, 2) * IH2 + WX(i, 3) * IH3
+            IH(2) = WY(i, 1) * IH1 + WY(i, 2) * IH2 + WY(i, 3) * IH3
+            IH(3) = WZ(i, 1) * IH1 + WZ(i, 2) * IH2 + WZ(i, 3) * IH3
+
+            ' A face already in the list (entered before, or given by an earlier operation of a
+            ' special form) is not added again.
+            For j = 1 To NP_F8
+                If Val(IHP_F8(j, 1)) = IH(1) And Val(IHP_F8(j, 2)) = IH(2) And Val(IHP_F8(j, 3)) = IH(3) Then Exit For
+            Next j
+
+            If j > NP_F8 Then
+                Call TR(sw)
+                If NP_MAX_ERR = 1 Then Exit Sub
+            End If
+        Next i
+
+    End Sub
+
     ''' <summary>
     ''' Appends one face built from IH, D0I and GRI. A nonzero sw adds the running suffix to the
     ''' trimmed name in TextBox13.

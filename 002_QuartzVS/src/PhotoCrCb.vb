@@ -2,9 +2,14 @@ Public Class PhotoCrCb
     Private Sub PhotoCrCb_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Top = 0
         Left = 0
+        KAN9 = Me
+        KAN9_EXIST = 1
         ' A blank bitmap keeps PictureBox1.Image from being Nothing before a photo is opened,
         ' since the mouse handlers copy it.
         PictureBox1.Image = New Bitmap(PictureBox1.ClientSize.Width, PictureBox1.ClientSize.Height)
+    End Sub
+    Private Sub PhotoCrCb_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        KAN9_EXIST = 0
     End Sub
     ''' <summary>
     ''' KeyPreview is set, so Escape closes the form even when a text box has focus.
@@ -17,10 +22,10 @@ Public Class PhotoCrCb
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim startDir
-        If Microsoft.VisualBasic.Right(Application.StartupPath, 1) = "\" Then
+        If Microsoft.VisualBasic.Right(Application.StartupPath, 1) = IO.Path.DirectorySeparatorChar Then
             startDir = Application.StartupPath
         Else
-            startDir = Application.StartupPath & "\"
+            startDir = Application.StartupPath & IO.Path.DirectorySeparatorChar
         End If
         startDir = "C:\Users\Pelrevio\Desktop\_新企画\"
 
@@ -40,7 +45,8 @@ Public Class PhotoCrCb
             Visible = True
             Exit Sub
         End If
-        PictureBox1.Image = Image.FromFile(path)
+        ' A Bitmap copy: Mono's PictureBox leaves a JPEG straight from FromFile blank.
+        PictureBox1.Image = New Bitmap(Image.FromFile(path))
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
