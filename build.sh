@@ -10,4 +10,7 @@ if [ -z "$DISPLAY" ]; then
 fi
 export LANG=ja_JP.UTF-8
 dotnet build CrystalSIM.slnx
-dotnet test CrystalSIM.slnx --no-build
+# One test project at a time: under dotnet test every program's startup folder is the same test host folder.
+for p in 001_SIM/tests/SIM.Tests.csproj 002_QuartzVS/tests/QuartzVS.Tests.vbproj 003_TwinProtocol/tests/TwinProtocol.Tests.vbproj; do
+  dotnet test "$p" --no-build
+done
