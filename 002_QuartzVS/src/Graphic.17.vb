@@ -394,7 +394,7 @@ Partial Public Class Graphic
                     Try
                         CC1 = Objj3.GetPixel(CENTER_X2 + CInt(X1), CENTER_Y2 + CInt(Y1))
                         CC2 = Objj3.GetPixel(CENTER_X2 + X2, CENTER_Y2 + Y2)
-                    Catch ex As ArgumentOutOfRangeException
+                    Catch ex As ArgumentException
                         ERR_CHK = 1
                     End Try
                     If ERR_CHK = 0 Then    '正常

@@ -356,8 +356,8 @@ Partial Public Class Graphic
 							' A point within EPS of a known vertex is merged into it. The new
 							' planes are added to its list, so vertices where four or more faces
 							' meet list them all.
+							N = 0
 							If NC <> 0 Then
-								N = 0
 								For L = 1 To NC
 									If (XC(L, 1) - X1) ^ 2 + (XC(L, 2) - Y1) ^ 2 + (XC(L, 3) - Z1) ^ 2 <= EPS2 Then
 										N = L

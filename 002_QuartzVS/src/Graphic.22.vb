@@ -14,6 +14,7 @@ Partial Public Class Graphic
         ''"Called by SUB  size_to_set
         ''"*****************************************************
         Dim L, kk, m, k, j, t3, t2, aa, S2 As Object
+        Dim NC, NL As Integer ' its own counters: the crystal's corners and edges stay in the globals
         Dim NT(300, 50) As Single
         Dim JCON(300) As Single
         Dim XCON(300, 3) As Single

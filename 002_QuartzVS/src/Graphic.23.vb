@@ -239,6 +239,12 @@ Partial Public Class Graphic
         End If
     End Sub
 
+    ' The arrow keys step the P-Q variants through PQ_Key; a focused button would otherwise take them to move the focus.
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If keyData = Keys.Left Or keyData = Keys.Up Or keyData = Keys.Right Or keyData = Keys.Down Then PQ_Key(keyData) : Return True
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
     ''' <summary>
     ''' The modifier flags are shared globals, so they are recorded before anything else. PQ_Key and
     ''' other code read shiftdown and ctldown later.

@@ -175,8 +175,8 @@ Partial Public Class Graphic
                     Dim myPen As New System.Drawing.Pen(System.Drawing.Color.Blue, 1)
                     ' Two strokes at plus and minus the offset draw the segment as a shaded band
                     ' instead of a single line.
-                    .DrawLine(myPen, C_X + X1 + kc, C_Y + Y1 + kd, C_X + X2 + ke, C_Y + Y2 + kf)
-                    .DrawLine(myPen, C_X + X1 - kc, C_Y + Y1 - kd, C_X + X2 - ke, C_Y + Y2 - kf)
+                    .DrawLine(myPen, CSng(C_X + X1 + kc), C_Y + Y1 + kd, C_X + X2 + ke, C_Y + Y2 + kf)
+                    .DrawLine(myPen, CSng(C_X + X1 - kc), C_Y + Y1 - kd, C_X + X2 - ke, C_Y + Y2 - kf)
                     myPen.Dispose()
                 End If
             Next i
@@ -206,8 +206,8 @@ Partial Public Class Graphic
                     ke = KS * kb * dy / d
                     kf = -KS * kb * dx / d
                     Dim myPen As New System.Drawing.Pen(System.Drawing.Color.Blue, 1)
-                    .DrawLine(myPen, C_X + X1 + kc, C_Y + Y1 + kd, C_X + X2 + ke, C_Y + Y2 + kf)
-                    .DrawLine(myPen, C_X + X1 - kc, C_Y + Y1 - kd, C_X + X2 - ke, C_Y + Y2 - kf)
+                    .DrawLine(myPen, CSng(C_X + X1 + kc), C_Y + Y1 + kd, C_X + X2 + ke, C_Y + Y2 + kf)
+                    .DrawLine(myPen, CSng(C_X + X1 - kc), C_Y + Y1 - kd, C_X + X2 - ke, C_Y + Y2 - kf)
                     myPen.Dispose()
                 End If
             Next i

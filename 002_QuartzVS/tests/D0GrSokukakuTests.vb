@@ -12,6 +12,7 @@ Public Class D0GrSokukakuTests
 
     Private Shared Sub Load(file As String)
         If KAN1 Is Nothing Then Global.QuartzVS.My.MyProject.Forms.Contorol.Show()
+        If FORM5_VISIBLE = 1 Then Global.QuartzVS.My.MyProject.Forms.D0Gr.Close() ' as the editor does
         OPEN_FDN = If(Path.IsPathRooted(file), file, Path.Combine(DataDir, file))
         Assert.Equal(0, KAN1.SUB_LOAD_DATA(0))
     End Sub
