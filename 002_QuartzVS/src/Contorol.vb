@@ -98,6 +98,8 @@ Public Class Contorol
         If DEMO <> 0 Then Exit Sub
         DEMO = 1
         DEMO1 = 0
+        'P-Q図を描く結晶（水晶18面・黄鉄鉱26面・タイトル"PQ-"）はP-Q図と共に回す
+        If VB.Left(UCase(TITLE), 3) = "PQ-" Or (NP = 18 And InStr(UCase(TITLE), "QUARTZ") > 0) Or (NP = 26 And InStr(UCase(TITLE), "PYRITE") > 0) Then DEMO_PQ = 1
         KAN3.Show()
         KAN3.Focus()
         Do While DEMO = 1 And KAN3_EXIST = 1
@@ -112,6 +114,7 @@ Public Class Contorol
             Next I
         Loop
         DEMO = 0
+        DEMO_PQ = 0
         SUB_PANEL_INIT()
     End Sub
 

@@ -541,6 +541,10 @@ Partial Public Class Graphic
             Case Windows.Forms.Keys.F1
                 Form3_stop()
 
+            Case Windows.Forms.Keys.Left, Windows.Forms.Keys.Up, Windows.Forms.Keys.Right, Windows.Forms.Keys.Down
+                ' Reached only when ProcessCmdKey was skipped: Mono's DoEvents (the demo's loop) does not pre-process keys.
+                PQ_Key(code)
+
             Case Windows.Forms.Keys.Space
                 ' This only raises the pause flag. The wait itself happens at the end of PQ_Key.
                 STP = " "

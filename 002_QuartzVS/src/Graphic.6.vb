@@ -33,7 +33,7 @@ Partial Public Class Graphic
 		For i = 0 To 4
 			' This draws vertical lines at Q = 0, 0.5, 1, 1.5 and 2, each running from P = 0 up to
 			' P = 2.
-			G.DrawLine(PenBlack, START_X + (BBX + i / 2) * IX, START_Y + (BBY + 2) * IY, START_X + (BBX + i / 2) * IX, START_Y + BBY * IY)
+			G.DrawLine(PenBlack, CSng(START_X + (BBX + i / 2) * IX), START_Y + (BBY + 2) * IY, CSng(START_X + (BBX + i / 2) * IX), START_Y + BBY * IY)
 		Next i
 		SP.X = START_X + BBX * IX - 10
 		SP.Y = START_Y + (BBY + 2) * IY + 5
@@ -46,7 +46,7 @@ Partial Public Class Graphic
 		For i = 0 To 4
 			' Rows are counted from the top, so i = 0 is P = 2.0 and the label is (4 - i) / 2
 			' rather than i / 2.
-			G.DrawLine(PenBlack, START_X + (BBX + 2) * IX, START_Y + (BBY + i / 2) * IY, START_X + (BBX) * IX, START_Y + (BBY + i / 2) * IY)
+			G.DrawLine(PenBlack, START_X + (BBX + 2) * IX, CSng(START_Y + (BBY + i / 2) * IY), START_X + (BBX) * IX, CSng(START_Y + (BBY + i / 2) * IY))
 			SP.X = START_X + BBX * IX - 30
 			' The label is shifted up 10 pixels so it sits roughly centred on its line.
 			SP.Y = START_Y + (BBY + i / 2) * IY - 10

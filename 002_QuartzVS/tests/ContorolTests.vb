@@ -105,11 +105,21 @@ Public Class ContorolTests
     Public Sub DemoTurnsUntilStopped()
         Load("quartz.txt")
         Dim z As Single = AXI(3)
+        Dim pq As Integer
         Dim stopper As New Timer With {.Interval = 500, .Enabled = True}
-        AddHandler stopper.Tick, Sub() DEMO = 0 ' as ESC / Z in the drawing window
+        AddHandler stopper.Tick, Sub()
+                                     stopper.Enabled = False
+                                     pq = DEMO_PQ
+                                     ' An arrow in the demo's loop comes as a KeyDown and steps Q by 0.04.
+                                     Handler(KAN3, "Kantei3_KeyDown", KAN3, New KeyEventArgs(Keys.Right))
+                                     DEMO = 0 ' as ESC / Z in the drawing window
+                                 End Sub
         KAN1.MenuItema1_Click(Nothing, Nothing)
         stopper.Dispose()
-        Assert.Equal(0, DEMO)
+        ' Quartz of 18 faces turns with its P–Q diagram.
+        Assert.Equal({1, 0, 0}, {pq, DEMO_PQ, DEMO})
+        Assert.Equal(0.54!, GR(Q_FROM))
+        Assert.Equal("［水晶の面成長速度変化による結晶外形変化］", KAN3.Label3.Text)
         Assert.NotEqual(z, AXI(3))
         Assert.Equal(CStr(AXI(3)), KAN1.TextBox21.Text)
     End Sub

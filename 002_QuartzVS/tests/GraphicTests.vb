@@ -168,6 +168,21 @@ Public Class GraphicTests
     End Sub
 
     <Fact>
+    Public Sub TwinTwoDrawsTheTurnedIndividual()
+        ' TWIN = 2: the second individual is the crystal turned TWIN_K = 60° about [111] (TWIN_KNP),
+        ' in the band, line and shaded drawings.
+        Load("twin2.txt")
+        For Each m As Integer In {0, 3, 13}
+            VMODE_3D = m
+            Dim turned As Byte() = Gif()
+            TWIN_K = 0
+            Assert.NotEqual(turned, Gif())
+            TWIN_K = 60
+        Next
+        VMODE_3D = 3
+    End Sub
+
+    <Fact>
     Public Sub VerticesHaveNoPlaceholders()
         ' Every corner of each growth step is a real one: three or more faces meet there.
         For Each f As String In {"cube.txt", "quartz.txt", "twin.txt"}
