@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Reflection
 Imports System.Windows.Forms
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -9,46 +7,6 @@ Imports System.Windows.Forms
 ''' scale, line width, label check, class text, demo and GIF export; then the rules under them.
 ''' </summary>
 Public Class ContorolTests
-
-    Private Shared ReadOnly DataDir As String = Path.Combine(Path.GetDirectoryName(GetType(ContorolTests).Assembly.Location), "data")
-
-    ''' <summary>Closes every message box that opens while it runs and counts them.</summary>
-    Private Class MsgBoxCloser
-        Implements IDisposable
-        Public Count As Integer
-        Private WithEvents T As New Timer With {.Interval = 100, .Enabled = True}
-        Private Sub T_Tick(sender As Object, e As EventArgs) Handles T.Tick
-            For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                If f.GetType().Name.Contains("MessageBox") Then Count += 1 : f.Close()
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            T.Dispose()
-        End Sub
-    End Class
-
-    Private Shared Function Panel() As Contorol
-        If KAN1 Is Nothing Then Global.QuartzVS.My.MyProject.Forms.Contorol.Show()
-        Return KAN1
-    End Function
-
-    Private Shared Function Load(name As String) As Integer
-        Dim p As Contorol = Panel()
-        OPEN_FDN = Path.Combine(DataDir, name)
-        Return p.SUB_LOAD_DATA(0)
-    End Function
-
-    Private Shared Sub Handler(target As Object, name As String, ParamArray args() As Object)
-        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Public).Invoke(target, args)
-    End Sub
-
-    Private Shared Function Gif(name As String) As Byte()
-        FDN = Path.Combine(Path.GetTempPath(), name)
-        GIF_SW = 1
-        KAN3.display()
-        GIF_SW = 0
-        Return File.ReadAllBytes(FDN)
-    End Function
 
     <Fact>
     Public Sub OpenDrawAndReload()
@@ -68,9 +26,9 @@ Public Class ContorolTests
         Assert.Equal("1", KAN1.TextBox24.Text)
         d.Close()
         ' A file that does not parse is refused with a message.
-        Using c As New MsgBoxCloser
+        Using c As New MsgBoxAnswerer
             Assert.Equal(1, Load("error.txt"))
-            Assert.Equal(1, c.Count)
+            Assert.Equal(1, c.Seen.Count)
         End Using
     End Sub
 

@@ -7,11 +7,6 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class CrCbTests
 
-    ' The forms' event handlers are Private, as the designer writes them.
-    Private Shared Sub Fire(ByVal f As Object, ByVal name As String, ByVal e As EventArgs)
-        f.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {Nothing, e})
-    End Sub
-
     Private Shared Sub WaitTimer(ByVal t As Timer)
         Dim limit As Date = Now.AddSeconds(5)
         While t.Enabled And Now < limit
@@ -22,7 +17,7 @@ Public Class CrCbTests
 
     Private Shared Sub Enter(ByVal box As TextBox, ByVal s As String)
         box.Text = s
-        Fire(KAN8, "TextBox_KeyDown", New KeyEventArgs(Keys.Enter))
+        Handler(KAN8, "TextBox_KeyDown", Nothing, New KeyEventArgs(Keys.Enter))
         WaitTimer(KAN8.Timer1)
     End Sub
 
@@ -40,7 +35,7 @@ Public Class CrCbTests
         FDN = IO.Path.GetTempFileName()
         GIF_SW = 1
         Try
-            Fire(KAN3, "Kantei3_KeyDown", New KeyEventArgs(Keys.W))    ' shaded drawing
+            Handler(KAN3, "Kantei3_KeyDown", Nothing, New KeyEventArgs(Keys.W))    ' shaded drawing
             Dim before As Color = Centre()
 
             KAN1.MenuItemt3.PerformClick()
@@ -80,7 +75,7 @@ Public Class CrCbTests
         Dim bmp As New Bitmap(320, 240)
         Graphics.FromImage(bmp).Clear(Color.FromArgb(200, 100, 50))
         KAN9.PictureBox1.Image = bmp
-        Fire(KAN9, "PictureBox1_MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
+        Handler(KAN9, "PictureBox1_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
         KAN9.Button2.PerformClick()
         Assert.Equal(0, KAN9_EXIST)
         WaitTimer(KAN8.Timer1)
@@ -112,7 +107,7 @@ Public Class CrCbTests
         Dim bmp As New Bitmap(32, 24)
         Graphics.FromImage(bmp).Clear(Color.FromArgb(r, g, b))
         k9.PictureBox1.Image = bmp
-        Fire(k9, "PictureBox1_MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
+        Handler(k9, "PictureBox1_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
         Assert.Equal(New String() {y, cr, cb, name}, New String() {k9.TextBox6.Text, k9.TextBox7.Text, k9.TextBox8.Text, k9.TextBox11.Text})
         k9.Button2.PerformClick()
         Assert.Equal(sent, k9.IsDisposed)

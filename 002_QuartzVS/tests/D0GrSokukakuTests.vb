@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
@@ -8,17 +7,9 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class D0GrSokukakuTests
 
-    Private Shared ReadOnly DataDir As String = Path.Combine(Path.GetDirectoryName(GetType(D0GrSokukakuTests).Assembly.Location), "data")
-
     Private Shared Sub Load(file As String)
-        If KAN1 Is Nothing Then Global.QuartzVS.My.MyProject.Forms.Contorol.Show()
         If FORM5_VISIBLE = 1 Then Global.QuartzVS.My.MyProject.Forms.D0Gr.Close() ' as the editor does
-        OPEN_FDN = If(Path.IsPathRooted(file), file, Path.Combine(DataDir, file))
-        Assert.Equal(0, KAN1.SUB_LOAD_DATA(0))
-    End Sub
-
-    Private Shared Sub Handler(target As Object, name As String, ParamArray args() As Object)
-        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
+        Assert.Equal(0, Common.Load(file))
     End Sub
 
     ''' <summary>Opens D0Gr as the editor does on its return (D0Gr.Show) and runs a job in it.</summary>

@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
@@ -8,33 +6,21 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class GraphicTests
 
-    Private Shared ReadOnly DataDir As String = Path.Combine(Path.GetDirectoryName(GetType(GraphicTests).Assembly.Location), "data")
-
     Private Shared Sub Load(name As String)
-        If KAN1 Is Nothing Then Global.QuartzVS.My.MyProject.Forms.Contorol.Show()
-        OPEN_FDN = Path.Combine(DataDir, name)
-        Assert.Equal(0, KAN1.SUB_LOAD_DATA(0))
-    End Sub
-
-    Private Shared Sub Fire(name As String, ParamArray args() As Object)
-        GetType(Graphic).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(KAN3, args)
+        Assert.Equal(0, Common.Load(name))
     End Sub
 
     Private Shared Sub Key(k As Keys)
-        Fire("Kantei3_KeyDown", KAN3, New KeyEventArgs(k))
+        Handler(KAN3, "Kantei3_KeyDown", KAN3, New KeyEventArgs(k))
     End Sub
 
     ' The arrows come in as a user's key press does: through ProcessCmdKey.
     Private Shared Sub Arrow(k As Keys)
-        Fire("ProcessCmdKey", New Message(), k)
+        Handler(KAN3, "ProcessCmdKey", New Message(), k)
     End Sub
 
     Private Shared Function Gif() As Byte()
-        FDN = Path.Combine(Path.GetTempPath(), "graphic_test.gif")
-        GIF_SW = 1
-        KAN3.display()
-        GIF_SW = 0
-        Return File.ReadAllBytes(FDN)
+        Return Common.Gif("graphic_test.gif")
     End Function
 
     <Fact>
@@ -62,7 +48,7 @@ Public Class GraphicTests
         Assert.Equal({29.0!, 29.0!}, {SC0, CSng(KAN1.TextBoxScale.Text)})
         Key(Keys.OemPeriod) : Key(Keys.OemPeriod)
         Assert.Equal(31.0!, SC0)
-        Fire("Graphic_MouseWheel", KAN3, New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120))
+        Handler(KAN3, "Graphic_MouseWheel", KAN3, New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120))
         Assert.Equal({30.0!, 30.0!}, {SC0, CSng(KAN1.HScrollBar2.Value)})
         ' U unfolds all 18 faces; H turns the net over; U again goes back.
         Key(Keys.U)
@@ -90,16 +76,16 @@ Public Class GraphicTests
         Key(Keys.N)
         Assert.Equal({18.43!, 9.47!}, {AXI(3), AXI(4)})
         ' A drag of 20 pixels right and 10 down turns the view by 10 and -5 degrees.
-        Fire("PictureBox1_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
-        Fire("PictureBox1_Mousemove", Nothing, New MouseEventArgs(MouseButtons.Left, 0, 80, 90, 0))
-        Fire("PictureBox1_MouseUp", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 80, 90, 0))
+        Handler(KAN3, "PictureBox1_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
+        Handler(KAN3, "PictureBox1_Mousemove", Nothing, New MouseEventArgs(MouseButtons.Left, 0, 80, 90, 0))
+        Handler(KAN3, "PictureBox1_MouseUp", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 80, 90, 0))
         Assert.Equal({28.0!, 4.0!}, {AXI(3), AXI(4)})
         ' Inertia off: the timer does nothing; on: each tick turns the view by the last drag.
-        Fire("Timer1_Tick", Nothing, EventArgs.Empty)
+        Handler(KAN3, "Timer1_Tick", Nothing, EventArgs.Empty)
         Assert.Equal(28.0!, AXI(3))
         KAN3.Button5_Click(Nothing, Nothing)
         Assert.Equal("慣性オン中", KAN3.Button5.Text)
-        Fire("Timer1_Tick", Nothing, EventArgs.Empty)
+        Handler(KAN3, "Timer1_Tick", Nothing, EventArgs.Empty)
         Assert.Equal({38.0!, 359.0!}, {AXI(3), AXI(4)})
         KAN3.Button5_Click(Nothing, Nothing)
         Assert.Equal(0, KANSEI)
@@ -138,7 +124,7 @@ Public Class GraphicTests
         Assert.Equal({0.5!, 1.1!}, {GR(1), GR(13)})
         Assert.Equal("0.5000", KAN1.TextBox14.Text)
         ' After an arrow the right button picks P and Q from the P–Q plane, 70 pixels a unit.
-        Fire("PictureBox1_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Right, 1, START_X + 140, START_Y + 70, 0))
+        Handler(KAN3, "PictureBox1_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Right, 1, START_X + 140, START_Y + 70, 0))
         Assert.Equal({2.0!, 2.0!}, {GR(Q_FROM), GR(P_FROM)})
         Assert.Equal(8, NC)                            ' m and z grow out: the r rhombohedron
     End Sub

@@ -9,43 +9,7 @@ Imports System.Windows.Forms
 ''' reads each one's text and sets its result.
 ''' </summary>
 Public Class MakeCristalTests
-
-    Private seen As New List(Of String)
-    Private answers As New Queue(Of DialogResult)
-    Private WithEvents closer As New Timer With {.Interval = 30}
-
-    Private Sub closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles closer.Tick
-        For Each f As Form In Application.OpenForms
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                seen.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                f.DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.No)
-                Exit For
-            End If
-        Next
-    End Sub
-
-    ' The handlers are Private, as the designer writes them.
-    Private Shared Sub Fire(ByVal f As Object, ByVal name As String, ByVal e As EventArgs)
-        f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, e})
-    End Sub
-
-    ' The editor opens the database beside the running executable, here the test host: the shipped
-    ' file (copied to the output folder with the program) is put there first.
-    Private Function Open() As Make_Cristal
-        Dim db As String = IO.Path.Combine(Application.StartupPath, "QuartzDB_直方.mdb")
-        Dim shipped() As Byte = IO.File.ReadAllBytes(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QuartzDB_直方.mdb"))
-        If Not IO.File.Exists(db) OrElse Not IO.File.ReadAllBytes(db).SequenceEqual(shipped) Then IO.File.WriteAllBytes(db, shipped)
-        closer.Start()
-        QuartzVS.My.MyProject.Forms.Contorol.Show()
-        KAN1.MenuItemt1.PerformClick()
-        Return QuartzVS.My.MyProject.Forms.Make_Cristal
-    End Function
-
-    ' Leaves through the close box, declining the copy to the panel when asked.
-    Private Sub Leave(ByVal f As Make_Cristal)
-        If Not f.IsDisposed Then f.Close()
-        closer.Stop()
-    End Sub
+    Inherits EditorTests
 
     Private Shared Function Search(ByVal f As Make_Cristal, ByVal name As String, Optional ByVal kind As Integer = 2, Optional ByVal formula As String = "", Optional ByVal cls As String = "") As List(Of String)
         f.TextBox19.Text = name : f.cboSearchName.SelectedIndex = kind
@@ -77,10 +41,10 @@ Public Class MakeCristalTests
             Assert.Equal({"Pyrite", "Chalcopyrite"}, Search(f, "pyrite", 3))
             Assert.Equal({"Fluorite"}, Search(f, "ほたる", 1))         ' ひらがな
             f.TextBox19.Text = "せっこう" : f.cboSearchName.SelectedIndex = 0
-            Fire(f, "TextBox19_KeyDown", New KeyEventArgs(Keys.Enter))   ' Enter searches
+            Handler(f, "TextBox19_KeyDown", f, New KeyEventArgs(Keys.Enter))   ' Enter searches
             Assert.Equal({"Gypsum"}, Names(f))
             Assert.Equal("1", f.TextBox15.Text)
-            Assert.Empty(seen)
+            Assert.Empty(Boxes.Seen)
         Finally
             Leave(f)
         End Try
@@ -130,10 +94,10 @@ Public Class MakeCristalTests
             Assert.Equal({"Fluorite", "Halite"}, Search(f, "", cls:="m3m"))
             Assert.Equal({"Calcite"}, Search(f, "ite", cls:="-3m"))
             Assert.Equal({"Zircon"}, Search(f, "", cls:="4/mmm"))
-            Assert.Empty(seen)
+            Assert.Empty(Boxes.Seen)
             Search(f, "", cls:="mmm")                                   ' not searchable: the SQL is left empty
-            Assert.StartsWith("入力したＳＱＬに誤りがあります", seen(0))
-            Assert.Equal("目的の鉱物は登録されていません。", seen(1))
+            Assert.StartsWith("入力したＳＱＬに誤りがあります", Boxes.Seen(0))
+            Assert.Equal("目的の鉱物は登録されていません。", Boxes.Seen(1))
         Finally
             Leave(f)
         End Try
@@ -147,9 +111,9 @@ Public Class MakeCristalTests
             Dim n As Integer = f.ListView1.Items.Count
             Search(f, "  ")
             Assert.Equal(n, f.ListView1.Items.Count)
-            Assert.Empty(seen)
+            Assert.Empty(Boxes.Seen)
             Assert.Empty(Search(f, "xyz"))
-            Assert.Equal({"目的の鉱物は登録されていません。"}, seen)
+            Assert.Equal({"目的の鉱物は登録されていません。"}, Boxes.Seen)
             Assert.Equal("DB検索", f.Button4.Text)
         Finally
             Leave(f)
@@ -163,7 +127,7 @@ Public Class MakeCristalTests
             ' 検索中止 pressed while the first hit is shown ends the scan there, without the no-hit message.
             AddHandler f.TextBox15.TextChanged, Sub() If f.TextBox15.Text = "1" Then f.Button16.PerformClick()
             Assert.Single(Search(f, "ite"))
-            Assert.Empty(seen)
+            Assert.Empty(Boxes.Seen)
             f.TextBox25.Text = "S" : f.TextBox27.Text = "m3"
             f.Button10.PerformClick()
             Assert.Equal(0, f.ListView1.Items.Count)
@@ -180,9 +144,9 @@ Public Class MakeCristalTests
             Search(f, "ite")                                        ' 出現度ソート is on: by rank
             Dim ranks As List(Of String) = f.ListView1.Items.Cast(Of ListViewItem)().Select(Function(it) it.SubItems(1).Text).ToList()
             Assert.Equal({"1", "1", "1", "1", "2", "2", "2", "2", "4"}, ranks)
-            Fire(f, "ListView1_ColumnClick", New ColumnClickEventArgs(2))
+            Handler(f, "ListView1_ColumnClick", f, New ColumnClickEventArgs(2))
             Assert.Equal("Albite", Names(f)(0))
-            Fire(f, "ListView1_ColumnClick", New ColumnClickEventArgs(2))   ' again: reversed
+            Handler(f, "ListView1_ColumnClick", f, New ColumnClickEventArgs(2))   ' again: reversed
             Assert.Equal("Sphalerite", Names(f)(0))
             f.CheckBox36.Checked = False
             Assert.Equal({"Pyrite", "Halite", "Fluorite"}, Search(f, "ite").GetRange(0, 3))  ' table order
@@ -197,20 +161,20 @@ Public Class MakeCristalTests
         Try
             Search(f, "calcite", 0)
             NP_F8 = 2                                                  ' faces present: asks to delete them
-            answers.Enqueue(DialogResult.Yes)
-            Fire(f, "ListView1_Click", EventArgs.Empty)
-            Assert.Equal({"現在の面データを削除しますか？"}, seen)
+            Boxes.Answers.Enqueue(DialogResult.Yes)
+            Handler(f, "ListView1_Click", f, EventArgs.Empty)
+            Assert.Equal({"現在の面データを削除しますか？"}, Boxes.Seen)
             Assert.Equal(0, NP_F8)
             Assert.Equal({"4.990", "4.990", "17.061", "90", "90", "120"}, {f.TextBox10.Text, f.TextBox11.Text, f.TextBox12.Text, f.TextBox7.Text, f.TextBox8.Text, f.TextBox9.Text})
             Assert.Equal("方解石", f.TextBox14.Text)
             Assert.Equal("-3m", CLASS_F8)
             Assert.True(f.CheckBox113.Checked)
             Search(f, "albite", 0)
-            Fire(f, "ListView1_Click", EventArgs.Empty)
+            Handler(f, "ListView1_Click", f, EventArgs.Empty)
             Assert.Equal({"8.14", "12.79", "7.16", "94.3", "116.6", "87.7"}, {f.TextBox10.Text, f.TextBox11.Text, f.TextBox12.Text, f.TextBox7.Text, f.TextBox8.Text, f.TextBox9.Text})
             Assert.Equal("-1", CLASS_F8)
             Assert.True(f.CheckBox86.Checked And Not f.CheckBox113.Checked)
-            Assert.Single(seen)
+            Assert.Single(Boxes.Seen)
         Finally
             Leave(f)
         End Try
@@ -222,9 +186,9 @@ Public Class MakeCristalTests
         Try
             f.CheckBox111.Checked = False
             f.TextBox7.Text = "100" : f.TextBox8.Text = "90" : f.TextBox9.Text = "120"
-            answers.Enqueue(DialogResult.Yes) : answers.Enqueue(DialogResult.No)
+            Boxes.Answers.Enqueue(DialogResult.Yes) : Boxes.Answers.Enqueue(DialogResult.No)
             f.CheckBox111.Checked = True                                   ' 4mm
-            Assert.Equal({"αが不正です。９０°に修正しますか？", "γが不正です。９０°に修正しますか？"}, seen)
+            Assert.Equal({"αが不正です。９０°に修正しますか？", "γが不正です。９０°に修正しますか？"}, Boxes.Seen)
             Assert.Equal({"90", "90", "120"}, {f.TextBox7.Text, f.TextBox8.Text, f.TextBox9.Text})
             Assert.Equal("4mm", CLASS_F8)
             Assert.Contains("4mm", f.Label41.Text)
@@ -265,7 +229,7 @@ Public Class MakeCristalTests
             Assert.StartsWith("b   :   2面 / 代表面 = ", f.ListBox1.Items(3))     ' group list
 
             f.ListBox1.SelectedIndex = 3                                    ' pick the b group
-            Fire(f, "ListBox1_Click", EventArgs.Empty)
+            Handler(f, "ListBox1_Click", f, EventArgs.Empty)
             Assert.Equal("b", f.TextBox21.Text)
             f.TextBox28.Text = "B1"
             f.Button12.PerformClick()                                       ' rename
@@ -312,9 +276,9 @@ Public Class MakeCristalTests
             f.TextBox13.Text = "x" : f.TextBox20.Text = "111"
             f.Button6.PerformClick()                                        ' clear the face input
             Assert.Equal("", f.TextBox13.Text & f.TextBox20.Text & f.TextBox1.Text)
-            answers.Enqueue(DialogResult.Yes)
+            Boxes.Answers.Enqueue(DialogResult.Yes)
             f.Button8.PerformClick()                                        ' delete all
-            Assert.Equal({"全てのデータを本当に削除しますか？"}, seen)
+            Assert.Equal({"全てのデータを本当に削除しますか？"}, Boxes.Seen)
             Assert.Equal(0, NP_F8)
             Assert.Equal("", CLASS_F8)
             Assert.False(f.CheckBox94.Checked)
@@ -329,28 +293,27 @@ Public Class MakeCristalTests
         Dim f As Make_Cristal = Open()
         AbcFaces(f)
         f.TextBox14.Text = "Topaz"
-        answers.Enqueue(DialogResult.Yes)
+        Boxes.Answers.Enqueue(DialogResult.Yes)
         f.Button2.PerformClick()                                            ' 戻る
-        Assert.Equal({"作成したデータを制御パネルに反映しますか？"}, seen)
+        Assert.Equal({"作成したデータを制御パネルに反映しますか？"}, Boxes.Seen)
         Assert.Equal({"6", "mmm", "Topaz"}, {KAN1.TextBox2.Text, KAN1.TextBox23.Text, KAN1.TextBox3.Text})
         Assert.Equal(1, FORM5_VISIBLE)                                     ' D0/Gr open, with the drawing
         Assert.Equal(1, KAN3_EXIST)
 
         f = Open()                                                          ' Esc closes the database
         Assert.Equal("6", f.TextBox6.Text)
-        Fire(f, "Make_Cristal_KeyDown", New KeyEventArgs(Keys.Escape))
+        Handler(f, "Make_Cristal_KeyDown", f, New KeyEventArgs(Keys.Escape))
         Assert.True(f.IsDisposed)
         Assert.Null(DBEg)
 
         f = Open()                                                          ' and opening again still works
         Assert.Equal({"Topaz"}, Search(f, "topaz", 0))
-        seen.Clear()
-        answers.Enqueue(DialogResult.No)
+        Boxes.Seen.Clear()
+        Boxes.Answers.Enqueue(DialogResult.No)
         f.TextBox14.Text = "changed"
         f.Close()                                                           ' close box, declining the copy
-        Assert.Equal({"作成したデータを制御パネルに反映しますか？"}, seen)
+        Assert.Equal({"作成したデータを制御パネルに反映しますか？"}, Boxes.Seen)
         Assert.Equal("Topaz", KAN1.TextBox3.Text)
-        closer.Stop()
     End Sub
 
 End Class

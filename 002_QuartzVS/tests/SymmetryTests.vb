@@ -1,6 +1,5 @@
 Imports System.Collections.Generic
 Imports System.Linq
-Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
@@ -9,28 +8,7 @@ Imports System.Windows.Forms
 ''' class. Message boxes (angle prompts, "既に登録済み") are answered No by a timer and recorded.
 ''' </summary>
 Public Class SymmetryTests
-
-    Private seen As New List(Of String)
-    Private WithEvents closer As New Timer With {.Interval = 30}
-
-    Private Sub closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles closer.Tick
-        For Each f As Form In Application.OpenForms
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                seen.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                f.DialogResult = DialogResult.No
-                Exit For
-            End If
-        Next
-    End Sub
-
-    Private Function Open() As Make_Cristal
-        Dim db As String = IO.Path.Combine(Application.StartupPath, "QuartzDB_直方.mdb")
-        If Not IO.File.Exists(db) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QuartzDB_直方.mdb"), db)
-        closer.Start()
-        QuartzVS.My.MyProject.Forms.Contorol.Show()
-        KAN1.MenuItemt1.PerformClick()
-        Return QuartzVS.My.MyProject.Forms.Make_Cristal
-    End Function
+    Inherits EditorTests
 
     ' Ticks the class box (its handler sets CLASS_F8), starts from no faces and generates {hkl}.
     Private Shared Function Generate(ByVal f As Make_Cristal, ByVal box As String, ByVal hkl As String) As List(Of String)
@@ -93,8 +71,7 @@ Public Class SymmetryTests
                 Assert.Equal(hc(0) & "=" & hc(1), hc(0) & "=" & Generate(f, box, hc(0)).Count)
             Next
         Finally
-            f.Close()
-            closer.Stop()
+            Leave(f)
         End Try
     End Sub
 
@@ -107,10 +84,9 @@ Public Class SymmetryTests
             Assert.Equal({"F1", "F2", "F3", "F4", "F5", "F6"}, NP_NAME_F8.Skip(1).Take(6))
             f.TextBox13.Text = "F" : f.TextBox20.Text = "-1.0.1" : f.Button1.PerformClick()
             Assert.Equal(6, NP_F8)                                      ' the same form again adds nothing
-            Assert.Equal("発生した面データは既に登録済みです。", seen.Last())
+            Assert.Equal("発生した面データは既に登録済みです。", Boxes.Seen.Last())
         Finally
-            f.Close()
-            closer.Stop()
+            Leave(f)
         End Try
     End Sub
 
