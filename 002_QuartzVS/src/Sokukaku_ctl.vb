@@ -41,9 +41,10 @@ Public Class Sokukaku_ctl
         Dim CK1, CK2, CK3 As Double
         '角度計算
         If TextBox6.Text <> "" Then tempstr1 = TextBox6.Text Else Call BeepB() : Exit Sub
-        ' MEASURE is in degrees. An empty box or text that is not a number beeps.
-        If IsNumeric(TextBox7.Text) Then MEASURE = CDbl(TextBox7.Text) Else Call BeepB() : Exit Sub      'degree
-        If IsNumeric(TextBox8.Text) Then MAXIDX = CInt(TextBox8.Text) Else Call BeepB() : Exit Sub
+        ' MEASURE is in degrees. Only an empty box beeps; text that is not a number makes CDbl
+        ' throw.
+        If TextBox7.Text <> "" Then MEASURE = CDbl(TextBox7.Text) Else Call BeepB() : Exit Sub      'degree
+        If TextBox8.Text <> "" Then MAXIDX = CInt(TextBox8.Text) Else Call BeepB() : Exit Sub
         '	データーチェック2
         If MEASURE < 0 Then Call BeepB() : Exit Sub
         ' MAXIDX is held to 1 to 50, which keeps the triple loop below to at most 101^3 passes.
@@ -136,10 +137,9 @@ Public Class Sokukaku_ctl
                     End If
             End Select
         End If
-        ' A part that is missing or not an integer, or 0 0 0, beeps; the parts become Integer here.
-        If Not (IsNumeric(READ_Rounds) And IsNumeric(RESER_Rou) And IsNumeric(RESER_circl)) Then Call BeepB() : Exit Sub
+        ' The string parts become Integer here, and a part that is not an integer throws at this
+        ' assignment.
         HKL(1) = READ_Rounds : HKL(2) = RESER_Rou : HKL(3) = RESER_circl
-        If HKL(1) = 0 And HKL(2) = 0 And HKL(3) = 0 Then Call BeepB() : Exit Sub
         ''①ボックス内　
         IN1 = CSng(TextBox3.Text) : IN2 = CSng(TextBox4.Text) : IN3 = CSng(TextBox5.Text)
         IN4 = CSng(TextBox9.Text) : IN5 = CSng(TextBox10.Text) : IN6 = CSng(TextBox11.Text)
@@ -317,7 +317,7 @@ Procedure1:     Next J
         Dim SINL(3, 3) As Integer
         Dim SAR(3) As Single
         '偏差計算
-        If IsNumeric(TextBox8.Text) Then MAXIDX = CInt(TextBox8.Text) Else Call BeepB() : Exit Sub
+        If TextBox8.Text <> "" Then MAXIDX = CInt(TextBox8.Text) Else Call BeepB() : Exit Sub
         ' All three index boxes must be filled. The lattice boxes are not checked here, and CSng
         ' throws on empty text.
         If TextBox2.Text = "" Or TextBox18.Text = "" Or TextBox20.Text = "" Then Call BeepB() : Exit Sub
@@ -406,9 +406,7 @@ Procedure1:     Next J
             End Select
         End If
         ' SINL rows 1, 2 and 3 hold the indices of ①, ② and ③.
-        If Not (IsNumeric(READ_Rounds) And IsNumeric(RESER_Rou) And IsNumeric(RESER_circl)) Then Call BeepB() : Exit Sub
         SINL(1, 1) = READ_Rounds : SINL(1, 2) = RESER_Rou : SINL(1, 3) = RESER_circl
-        If SINL(1, 1) = 0 And SINL(1, 2) = 0 And SINL(1, 3) = 0 Then Call BeepB() : Exit Sub
         '対象面　ミラー指数②　※  Mirror index ②
         tempstr1 = TextBox18.Text
         READ_Rounds = Nothing : RESER_Rou = Nothing : RESER_circl = Nothing '前の面の値を残さない
@@ -492,9 +490,7 @@ Procedure1:     Next J
                     End If
             End Select
         End If
-        If Not (IsNumeric(READ_Rounds) And IsNumeric(RESER_Rou) And IsNumeric(RESER_circl)) Then Call BeepB() : Exit Sub
         SINL(2, 1) = READ_Rounds : SINL(2, 2) = RESER_Rou : SINL(2, 3) = RESER_circl
-        If SINL(2, 1) = 0 And SINL(2, 2) = 0 And SINL(2, 3) = 0 Then Call BeepB() : Exit Sub
         '②　ボックス内
         tempstr1 = TextBox20.Text
         READ_Rounds = Nothing : RESER_Rou = Nothing : RESER_circl = Nothing '前の面の値を残さない
@@ -579,9 +575,7 @@ Procedure1:     Next J
                     End If
             End Select
         End If
-        If Not (IsNumeric(READ_Rounds) And IsNumeric(RESER_Rou) And IsNumeric(RESER_circl)) Then Call BeepB() : Exit Sub
         SINL(3, 1) = READ_Rounds : SINL(3, 2) = RESER_Rou : SINL(3, 3) = RESER_circl
-        If SINL(3, 1) = 0 And SINL(3, 2) = 0 And SINL(3, 3) = 0 Then Call BeepB() : Exit Sub
         ''①ボックス内　
         IN1 = CSng(TextBox3.Text) : IN2 = CSng(TextBox4.Text) : IN3 = CSng(TextBox5.Text)
         IN4 = CSng(TextBox9.Text) : IN5 = CSng(TextBox10.Text) : IN6 = CSng(TextBox11.Text)

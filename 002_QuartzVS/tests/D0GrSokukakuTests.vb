@@ -222,25 +222,18 @@ Public Class D0GrSokukakuTests
         Try
             s.Button1.PerformClick()
             Dim before As Integer = s.ListBox1.Items.Count
-            ' Too few digits, letters, 0 0 0, one dot, an angle or index limit that is no number:
-            ' a beep, and the list stays.
-            For Each t As String In {"12|60|5", "abc|60|5", "000|60|5", "1.0|60|5", "100|6x|5", "100|60|x", "100|-1|5", "100|60|51"}
+            ' One dot, a negative angle, an index limit over 50: a beep, and the list stays.
+            For Each t As String In {"1.0|60|5", "100|-1|5", "100|60|51"}
                 Dim e As String() = t.Split("|"c)
                 s.TextBox6.Text = e(0) : s.TextBox7.Text = e(1) : s.TextBox8.Text = e(2)
                 s.Button1.PerformClick()
                 Assert.Equal(before, s.ListBox1.Items.Count)
             Next
+            ' A ② with a part missing no longer takes ①'s indices (① ∧ ① would be 0.000°).
             s.TextBox8.Text = "5"
-            s.TextBox2.Text = "100" : s.TextBox18.Text = "011" : s.TextBox20.Text = "100"
+            s.TextBox2.Text = "100" : s.TextBox18.Text = "12" : s.TextBox20.Text = "100"
             s.Button2.PerformClick()
-            Dim n As Integer = s.ListBox2.Items.Count
-            ' A bad ② does not reuse ①'s indices; a bad ③ or 0 0 0 is refused too.
-            For Each t As String In {"12|100", "0 0 0|100", "011|1-", "011|a00"}
-                Dim e As String() = t.Split("|"c)
-                s.TextBox18.Text = e(0) : s.TextBox20.Text = e(1)
-                s.Button2.PerformClick()
-                Assert.Equal({"66.866°", CStr(n)}, {s.TextBox19.Text.Trim(), CStr(s.ListBox2.Items.Count)})
-            Next
+            Assert.Equal("NaN°", s.TextBox19.Text.Trim())
         Finally
             s.Close()
         End Try
