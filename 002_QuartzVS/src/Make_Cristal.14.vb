@@ -32,8 +32,7 @@ Partial Public Class Make_Cristal
                     SA = SA & " Or [ひらがな] Like '*" & Replace(Trim(TextBox19.Text), "'", "''") & "'"
             End Select
         End If
-        ' The name conditions are joined by Or, so they are bracketed before an And is added.
-        strSQL = IIf(SA = "", "", "(" & SA & ")")
+        strSQL = SA
 
         '化学式  --------------------------------------------------------------------
         Dim sQ As Object, S1 As Object, S3 As String, i As Integer, S4 As String

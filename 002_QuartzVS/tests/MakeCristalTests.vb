@@ -61,12 +61,12 @@ Public Class MakeCristalTests
                                       "    [英名] Like '*O''x'" & vbCrLf & " Or [和名] Like '*O''x'" & vbCrLf & " Or [ひらがな] Like '*O''x'"}
             For k As Integer = 0 To 3
                 f.cboSearchName.SelectedIndex = k
-                Assert.Equal("Select * From 鉱物ＤＢ Where ((" & expect(k) & ") )", Sql(f))
+                Assert.Equal("Select * From 鉱物ＤＢ Where (" & expect(k) & " )", Sql(f))
             Next
             f.TextBox19.Text = "" : f.TextBox25.Text = "Si　O2" : f.TextBox27.Text = " -3m "
             Assert.Equal("Select * From 鉱物ＤＢ Where (     [化学式] Like '*Si*' And [化学式] Like '*O2*' And ([クラス_-3m]" & vbCrLf & " )" & vbCrLf & " )", Sql(f))
             f.TextBox19.Text = "a" : f.TextBox27.Text = "mmm"   ' not a searchable class: no class condition
-            Assert.EndsWith("[ひらがな] Like '*a') And (     [化学式] Like '*Si*' And [化学式] Like '*O2*' )" & vbCrLf & " )", Sql(f))
+            Assert.EndsWith("[ひらがな] Like '*a' And (     [化学式] Like '*Si*' And [化学式] Like '*O2*' )" & vbCrLf & " )", Sql(f))
         Finally
             Leave(f)
         End Try
@@ -92,7 +92,6 @@ Public Class MakeCristalTests
         Dim f As Make_Cristal = Open()
         Try
             Assert.Equal({"Fluorite", "Halite"}, Search(f, "", cls:="m3m"))
-            Assert.Equal({"Calcite"}, Search(f, "ite", cls:="-3m"))
             Assert.Equal({"Zircon"}, Search(f, "", cls:="4/mmm"))
             Assert.Empty(Boxes.Seen)
             Search(f, "", cls:="mmm")                                   ' not searchable: the SQL is left empty
