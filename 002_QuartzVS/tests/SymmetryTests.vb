@@ -24,7 +24,7 @@ Public Class SymmetryTests
         Return l
     End Function
 
-    ' Each row: class box, then hkl=count pairs; the first is a general form {123}.
+    ' Each row: class box, then hkl=count pairs; the first is the general form {123}.
     <Theory>
     <InlineData("CheckBox76", "123=1 100=1")>
     <InlineData("CheckBox86", "123=2 100=2")>
@@ -70,6 +70,8 @@ Public Class SymmetryTests
                 Dim hc() As String = p.Split("="c)
                 Assert.Equal(hc(0) & "=" & hc(1), hc(0) & "=" & Generate(f, box, hc(0)).Count)
             Next
+            ' The drawing's CLASS line names the system and the general form's count for the class set.
+            Assert.EndsWith("一般形の面数 " & forms.Split(" "c, "="c)(1) & "）", KAN1.CLASS_INF(CLASS_F8))
         Finally
             Leave(f)
         End Try
