@@ -435,7 +435,7 @@ Partial Public Class Form1
         Me.Label18.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.Label18.Location = New System.Drawing.Point(800, 230)
         Me.Label18.Name = "Label18"
-        Me.Label18.Size = New System.Drawing.Size(150, 18)
+        Me.Label18.Size = New System.Drawing.Size(150, 24)
         Me.Label18.TabIndex = 15
         '
         'Label19
@@ -443,7 +443,7 @@ Partial Public Class Form1
         Me.Label19.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.Label19.Location = New System.Drawing.Point(955, 230)
         Me.Label19.Name = "Label19"
-        Me.Label19.Size = New System.Drawing.Size(150, 18)
+        Me.Label19.Size = New System.Drawing.Size(150, 24)
         Me.Label19.TabIndex = 16
         '
         'Label20
@@ -451,7 +451,7 @@ Partial Public Class Form1
         Me.Label20.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.Label20.Location = New System.Drawing.Point(1110, 230)
         Me.Label20.Name = "Label20"
-        Me.Label20.Size = New System.Drawing.Size(150, 18)
+        Me.Label20.Size = New System.Drawing.Size(150, 24)
         Me.Label20.TabIndex = 17
         '
         'Button15
