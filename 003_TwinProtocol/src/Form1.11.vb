@@ -62,11 +62,6 @@ Partial Public Class Form1
 
     End Sub
 
-    ' Clears the picks and read-outs before a load, as Button2 does.
-    Private Sub Button2_Click_A(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Button2_Click(sender, e)
-    End Sub
-
 
     ''' <summary>
     ''' Only the minimum and maximum per axis matter here, so an empty model (NC = 0) leaves the

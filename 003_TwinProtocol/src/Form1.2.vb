@@ -24,7 +24,7 @@ Partial Public Class Form1
 		Dim s As Object
 		
 		LOAD_BUSY = 1
-		Button2_Click_A(sender, e)
+		Button2_Click(sender, e)
 		
 		PictureBox1.Image = New System.Drawing.Bitmap(PictureBox1.Width, PictureBox1.Height)
 		System.Drawing.Graphics.FromImage(PictureBox1.Image).FillRectangle(System.Drawing.Brushes.White, 0, 0, PictureBox1.Width, PictureBox1.Height)
@@ -69,7 +69,7 @@ Partial Public Class Form1
 		Loop 
 		stb.Close()
 		
-		Button2_Click_A(sender, e)
+		Button2_Click(sender, e)
 		
 		If SF = 1 Then
 			SUB_LOAD_DATA_ASCII()
