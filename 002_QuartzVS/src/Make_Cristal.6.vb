@@ -313,17 +313,7 @@ Partial Public Class Make_Cristal
 
         ' Operations 2 to 4 are the twofolds of 222; 5 is the inversion and 6 to 8 are the
         ' mirrors normal to c, b and a.
-        WX(2, 1) = -1 : WX(2, 2) = 0 : WX(2, 3) = 0
-        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
-        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
-
-        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
-        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
-        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
-
-        WX(4, 1) = 1 : WX(4, 2) = 0 : WX(4, 3) = 0
-        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
-        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = -1
+        SYMMETRY_OP_6()
 
         WX(5, 1) = -1 : WX(5, 2) = 0 : WX(5, 3) = 0
         WY(5, 1) = 0 : WY(5, 2) = -1 : WY(5, 3) = 0
@@ -383,17 +373,7 @@ Partial Public Class Make_Cristal
     Public Sub SYMMETRY_OP_11()
 
         ' Operations 2 to 4 are those of class 4; 5 to 8 are 1 to 4 combined with the inversion.
-        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
-        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
-        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
-
-        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
-        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
-        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = 1
-
-        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
-        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
-        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+        SYMMETRY_OP_9()
 
         WX(5, 1) = -1 : WX(5, 2) = 0 : WX(5, 3) = 0
         WY(5, 1) = 0 : WY(5, 2) = -1 : WY(5, 3) = 0
@@ -417,17 +397,7 @@ Partial Public Class Make_Cristal
     Public Sub SYMMETRY_OP_12()
 
         ' The fourfold group of class 4, then twofolds about a, b and the two diagonals.
-        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
-        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
-        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
-
-        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
-        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
-        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = 1
-
-        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
-        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
-        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+        SYMMETRY_OP_9()
 
         WX(5, 1) = 1 : WX(5, 2) = 0 : WX(5, 3) = 0
         WY(5, 1) = 0 : WY(5, 2) = -1 : WY(5, 3) = 0
@@ -452,17 +422,7 @@ Partial Public Class Make_Cristal
 
         ' The fourfold group of class 4, then mirrors normal to a and b and the two diagonal
         ' mirrors.
-        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
-        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
-        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = 1
-
-        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
-        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
-        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = 1
-
-        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
-        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
-        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+        SYMMETRY_OP_9()
 
         WX(5, 1) = -1 : WX(5, 2) = 0 : WX(5, 3) = 0
         WY(5, 1) = 0 : WY(5, 2) = 1 : WY(5, 3) = 0
@@ -487,17 +447,7 @@ Partial Public Class Make_Cristal
 
         ' Twofolds on the a and b axes and mirrors through the diagonals; SYMMETRY_OP_114 is the
         ' setting with the mirrors on the a and b axes.
-        WX(2, 1) = 0 : WX(2, 2) = -1 : WX(2, 3) = 0
-        WY(2, 1) = 1 : WY(2, 2) = 0 : WY(2, 3) = 0
-        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
-
-        WX(3, 1) = 0 : WX(3, 2) = 1 : WX(3, 3) = 0
-        WY(3, 1) = -1 : WY(3, 2) = 0 : WY(3, 3) = 0
-        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
-
-        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
-        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
-        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
+        SYMMETRY_OP_10()    ' operations 2 to 4 of class -4
 
         WX(5, 1) = 1 : WX(5, 2) = 0 : WX(5, 3) = 0
         WY(5, 1) = 0 : WY(5, 2) = -1 : WY(5, 3) = 0
@@ -573,49 +523,7 @@ Partial Public Class Make_Cristal
 
         ' Operations 2 to 12 are those of class 23; 13 to 24 are 1 to 12 with every sign reversed
         ' (13 is the inversion).
-        WX(2, 1) = 1 : WX(2, 2) = 0 : WX(2, 3) = 0
-        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
-        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
-
-        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
-        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
-        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
-
-        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
-        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
-        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
-
-        WX(5, 1) = 0 : WX(5, 2) = 0 : WX(5, 3) = 1
-        WY(5, 1) = 1 : WY(5, 2) = 0 : WY(5, 3) = 0
-        WZ(5, 1) = 0 : WZ(5, 2) = 1 : WZ(5, 3) = 0
-
-        WX(6, 1) = 0 : WX(6, 2) = 0 : WX(6, 3) = 1
-        WY(6, 1) = -1 : WY(6, 2) = 0 : WY(6, 3) = 0
-        WZ(6, 1) = 0 : WZ(6, 2) = -1 : WZ(6, 3) = 0
-
-        WX(7, 1) = 0 : WX(7, 2) = 0 : WX(7, 3) = -1
-        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
-        WZ(7, 1) = 0 : WZ(7, 2) = -1 : WZ(7, 3) = 0
-
-        WX(8, 1) = 0 : WX(8, 2) = 0 : WX(8, 3) = -1
-        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
-        WZ(8, 1) = 0 : WZ(8, 2) = 1 : WZ(8, 3) = 0
-
-        WX(9, 1) = 0 : WX(9, 2) = 1 : WX(9, 3) = 0
-        WY(9, 1) = 0 : WY(9, 2) = 0 : WY(9, 3) = 1
-        WZ(9, 1) = 1 : WZ(9, 2) = 0 : WZ(9, 3) = 0
-
-        WX(10, 1) = 0 : WX(10, 2) = 1 : WX(10, 3) = 0
-        WY(10, 1) = 0 : WY(10, 2) = 0 : WY(10, 3) = -1
-        WZ(10, 1) = -1 : WZ(10, 2) = 0 : WZ(10, 3) = 0
-
-        WX(11, 1) = 0 : WX(11, 2) = -1 : WX(11, 3) = 0
-        WY(11, 1) = 0 : WY(11, 2) = 0 : WY(11, 3) = 1
-        WZ(11, 1) = -1 : WZ(11, 2) = 0 : WZ(11, 3) = 0
-
-        WX(12, 1) = 0 : WX(12, 2) = -1 : WX(12, 3) = 0
-        WY(12, 1) = 0 : WY(12, 2) = 0 : WY(12, 3) = -1
-        WZ(12, 1) = 1 : WZ(12, 2) = 0 : WZ(12, 3) = 0
+        SYMMETRY_OP_28()
 
         WX(13, 1) = -1 : WX(13, 2) = 0 : WX(13, 3) = 0
         WY(13, 1) = 0 : WY(13, 2) = -1 : WY(13, 3) = 0
@@ -672,49 +580,7 @@ Partial Public Class Make_Cristal
 
         ' Operations 2 to 12 are those of class 23; 13 to 24 swap two indices and flip one or all three
         ' signs, the fourfold and twofold rotations about a, b, c and the diagonals.
-        WX(2, 1) = 1 : WX(2, 2) = 0 : WX(2, 3) = 0
-        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
-        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
-
-        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
-        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
-        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
-
-        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
-        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
-        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
-
-        WX(5, 1) = 0 : WX(5, 2) = 0 : WX(5, 3) = 1
-        WY(5, 1) = 1 : WY(5, 2) = 0 : WY(5, 3) = 0
-        WZ(5, 1) = 0 : WZ(5, 2) = 1 : WZ(5, 3) = 0
-
-        WX(6, 1) = 0 : WX(6, 2) = 0 : WX(6, 3) = 1
-        WY(6, 1) = -1 : WY(6, 2) = 0 : WY(6, 3) = 0
-        WZ(6, 1) = 0 : WZ(6, 2) = -1 : WZ(6, 3) = 0
-
-        WX(7, 1) = 0 : WX(7, 2) = 0 : WX(7, 3) = -1
-        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
-        WZ(7, 1) = 0 : WZ(7, 2) = -1 : WZ(7, 3) = 0
-
-        WX(8, 1) = 0 : WX(8, 2) = 0 : WX(8, 3) = -1
-        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
-        WZ(8, 1) = 0 : WZ(8, 2) = 1 : WZ(8, 3) = 0
-
-        WX(9, 1) = 0 : WX(9, 2) = 1 : WX(9, 3) = 0
-        WY(9, 1) = 0 : WY(9, 2) = 0 : WY(9, 3) = 1
-        WZ(9, 1) = 1 : WZ(9, 2) = 0 : WZ(9, 3) = 0
-
-        WX(10, 1) = 0 : WX(10, 2) = 1 : WX(10, 3) = 0
-        WY(10, 1) = 0 : WY(10, 2) = 0 : WY(10, 3) = -1
-        WZ(10, 1) = -1 : WZ(10, 2) = 0 : WZ(10, 3) = 0
-
-        WX(11, 1) = 0 : WX(11, 2) = -1 : WX(11, 3) = 0
-        WY(11, 1) = 0 : WY(11, 2) = 0 : WY(11, 3) = 1
-        WZ(11, 1) = -1 : WZ(11, 2) = 0 : WZ(11, 3) = 0
-
-        WX(12, 1) = 0 : WX(12, 2) = -1 : WX(12, 3) = 0
-        WY(12, 1) = 0 : WY(12, 2) = 0 : WY(12, 3) = -1
-        WZ(12, 1) = 1 : WZ(12, 2) = 0 : WZ(12, 3) = 0
+        SYMMETRY_OP_28()
 
         WX(13, 1) = 0 : WX(13, 2) = -1 : WX(13, 3) = 0
         WY(13, 1) = -1 : WY(13, 2) = 0 : WY(13, 3) = 0
@@ -771,49 +637,7 @@ Partial Public Class Make_Cristal
 
         ' Operations 2 to 12 are those of class 23; 13 to 24 swap two indices and flip none or two
         ' signs, the diagonal mirrors and the fourfold rotoinversions.
-        WX(2, 1) = 1 : WX(2, 2) = 0 : WX(2, 3) = 0
-        WY(2, 1) = 0 : WY(2, 2) = -1 : WY(2, 3) = 0
-        WZ(2, 1) = 0 : WZ(2, 2) = 0 : WZ(2, 3) = -1
-
-        WX(3, 1) = -1 : WX(3, 2) = 0 : WX(3, 3) = 0
-        WY(3, 1) = 0 : WY(3, 2) = 1 : WY(3, 3) = 0
-        WZ(3, 1) = 0 : WZ(3, 2) = 0 : WZ(3, 3) = -1
-
-        WX(4, 1) = -1 : WX(4, 2) = 0 : WX(4, 3) = 0
-        WY(4, 1) = 0 : WY(4, 2) = -1 : WY(4, 3) = 0
-        WZ(4, 1) = 0 : WZ(4, 2) = 0 : WZ(4, 3) = 1
-
-        WX(5, 1) = 0 : WX(5, 2) = 0 : WX(5, 3) = 1
-        WY(5, 1) = 1 : WY(5, 2) = 0 : WY(5, 3) = 0
-        WZ(5, 1) = 0 : WZ(5, 2) = 1 : WZ(5, 3) = 0
-
-        WX(6, 1) = 0 : WX(6, 2) = 0 : WX(6, 3) = 1
-        WY(6, 1) = -1 : WY(6, 2) = 0 : WY(6, 3) = 0
-        WZ(6, 1) = 0 : WZ(6, 2) = -1 : WZ(6, 3) = 0
-
-        WX(7, 1) = 0 : WX(7, 2) = 0 : WX(7, 3) = -1
-        WY(7, 1) = 1 : WY(7, 2) = 0 : WY(7, 3) = 0
-        WZ(7, 1) = 0 : WZ(7, 2) = -1 : WZ(7, 3) = 0
-
-        WX(8, 1) = 0 : WX(8, 2) = 0 : WX(8, 3) = -1
-        WY(8, 1) = -1 : WY(8, 2) = 0 : WY(8, 3) = 0
-        WZ(8, 1) = 0 : WZ(8, 2) = 1 : WZ(8, 3) = 0
-
-        WX(9, 1) = 0 : WX(9, 2) = 1 : WX(9, 3) = 0
-        WY(9, 1) = 0 : WY(9, 2) = 0 : WY(9, 3) = 1
-        WZ(9, 1) = 1 : WZ(9, 2) = 0 : WZ(9, 3) = 0
-
-        WX(10, 1) = 0 : WX(10, 2) = 1 : WX(10, 3) = 0
-        WY(10, 1) = 0 : WY(10, 2) = 0 : WY(10, 3) = -1
-        WZ(10, 1) = -1 : WZ(10, 2) = 0 : WZ(10, 3) = 0
-
-        WX(11, 1) = 0 : WX(11, 2) = -1 : WX(11, 3) = 0
-        WY(11, 1) = 0 : WY(11, 2) = 0 : WY(11, 3) = 1
-        WZ(11, 1) = -1 : WZ(11, 2) = 0 : WZ(11, 3) = 0
-
-        WX(12, 1) = 0 : WX(12, 2) = -1 : WX(12, 3) = 0
-        WY(12, 1) = 0 : WY(12, 2) = 0 : WY(12, 3) = -1
-        WZ(12, 1) = 1 : WZ(12, 2) = 0 : WZ(12, 3) = 0
+        SYMMETRY_OP_28()
 
         WX(13, 1) = 0 : WX(13, 2) = 1 : WX(13, 3) = 0
         WY(13, 1) = 1 : WY(13, 2) = 0 : WY(13, 3) = 0
