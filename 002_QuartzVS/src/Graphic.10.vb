@@ -309,6 +309,7 @@ Cont_6:
                         ' The string is cut after the last bar column: 6 characters for three
                         ' indices, 8 for four.
                         Str3 = Strings.Left(Str3, Nd)
+                        MRC.DrawString(Str3, MFonts, System.Drawing.Brushes.Blue, MV0)
                     Else
                         ' With single digits, each bar sits directly above its digit column.
                         If (NC5 = 1) Then
@@ -360,6 +361,8 @@ Cont_6:
                 End If
                 If (VMODE_3D = 3 Or VMODE_3D = 7) Then MRC.DrawString(NP_NAME(NP4), MFonts, System.Drawing.Brushes.Blue, MV0)
             End If
+            MV0.X = CSng(C_X + XAVE(NP4) - 200 / NC4)
+            MV0.Y = CSng(C_Y + YAVE(NP4) - 100 / NC4)
             If (VMODE_3D = 4 Or VMODE_3D = 8) Then MRC.DrawString(NP4, MFonts, System.Drawing.Brushes.Blue, MV0)
 Cont_13:
         Next NP4
