@@ -276,21 +276,24 @@ Partial Public Class Graphic
             PV1 = hs1 * XD + hs2 * YD + hs3 * ZD
             If PV1 < 0 Then PV1 = 0
 
-            ' With no spread, the shade keeps the TEST values from the previous face. This
-            ' includes the case where hsk and hst were never set and are both Empty.
+            ' With no spread, the face gets the base colour. This includes the case where hsk
+            ' and hst were never set and are both Empty.
             If hsk - hst = 0 Then
                 IPSORT2 = 20
+                TEST = Math.Min(255, Math.Max(0, CInt(Cr)))
+                TEST_g = Math.Min(255, Math.Max(0, CInt(Cg)))
+                TEST_r = Math.Min(255, Math.Max(0, CInt(Cb)))
             Else
                 If KAN8_EXIST = 0 Then  'KAN8が存在しないとき
-                    ' A face whose PV1 equals hsk-hst gets 62 added to each channel, for example
+                    ' A face whose PV1 equals hsk gets 62 added to each channel, for example
                     ' red 182+62=244.
-                    TEST = CInt(Cr + PV1 / (hsk - hst) * (C_Ymax - C_Ymin))
-                    TEST_g = CInt(Cg + PV1 / (hsk - hst) * (C_Ymax - C_Ymin))
-                    TEST_r = CInt(Cb + PV1 / (hsk - hst) * (C_Ymax - C_Ymin))
+                    TEST = CInt(Cr + (PV1 - hst) / (hsk - hst) * (C_Ymax - C_Ymin))
+                    TEST_g = CInt(Cg + (PV1 - hst) / (hsk - hst) * (C_Ymax - C_Ymin))
+                    TEST_r = CInt(Cb + (PV1 - hst) / (hsk - hst) * (C_Ymax - C_Ymin))
                 Else
-                    TEST = CInt(Cr + PV1 / (hsk - hst) * (C_Ymax - C_Ymin))
-                    TEST_g = CInt(Cg + PV1 / (hsk - hst) * (C_Ymax - C_Ymin))
-                    TEST_r = CInt(Cb + PV1 / (hsk - hst) * (C_Ymax - C_Ymin))
+                    TEST = CInt(Cr + (PV1 - hst) / (hsk - hst) * (C_Ymax - C_Ymin))
+                    TEST_g = CInt(Cg + (PV1 - hst) / (hsk - hst) * (C_Ymax - C_Ymin))
+                    TEST_r = CInt(Cb + (PV1 - hst) / (hsk - hst) * (C_Ymax - C_Ymin))
                 End If
                 'マイナスや上限を超えたものは少ないので、ＳＲＣＣＯＰＹする前にすぐに補正する
                 If TEST < 0 Then TEST = 0
@@ -369,10 +372,12 @@ Partial Public Class Graphic
                     If 9 <= VMODE_3D And VMODE_3D <= 12 Then
                         Dim Bx1 As SolidBrush = New SolidBrush(Color.FromArgb(IPSORT2 * TEST, IPSORT2 * TEST_g, IPSORT2 * TEST_r))
                         G.FillPolygon(Bx1, cx, FillMode.Winding)
+                        Bx1.Dispose()
 
                     Else
                         Dim Bx1 As SolidBrush = New SolidBrush(Color.FromArgb(TEST, TEST_g, TEST_r))
                         G.FillPolygon(Bx1, cx, FillMode.Winding)
+                        Bx1.Dispose()
                     End If
 
                 End If
@@ -461,8 +466,6 @@ Partial Public Class Graphic
                     If IHP(p, 2) < 0 Then Mid(fa, 2) = "-"
                     If IHP(p, 1) + IHP(p, 2) > 0 Then Mid(fa, 3) = "-"
                     If IHP(p, 3) < 0 Then Mid(fa, 4) = "-"
-                    ' With N8 at 1, the four-index sign row is printed empty.
-                    If N8 = 1 Then fa = ""
                 Else
                     fa = "   "
                     If IHP(p, 1) < 0 Then Mid(fa, 1) = "-"
@@ -486,14 +489,6 @@ Partial Public Class Graphic
                 Else
                     If NH = 1 Then
                         fa = Sqrt(IHP(p, 1) ^ 2) & Sqrt(IHP(p, 2) ^ 2) & Sqrt((IHP(p, 1) + IHP(p, 2)) ^ 2) & Sqrt(IHP(p, 3) ^ 2)
-                        If N8 = 1 Then
-                            ' For the face -1,2,-2, the normal components are printed at 0,200
-                            ' instead of the indices.
-                            If IHP(p, 1) = -1 And IHP(p, 2) = 2 And IHP(p, 3) = -2 Then
-                                point1.X = 0 : point1.Y = 200
-                                fa = H2(p, 1) & "   " & H2(p, 2) & "   " & H2(p, 3)
-                            End If
-                        End If
                     Else
                         fa = Sqrt(IHP(p, 1) ^ 2) & Sqrt(IHP(p, 2) ^ 2) & Sqrt(IHP(p, 3) ^ 2)
                     End If
