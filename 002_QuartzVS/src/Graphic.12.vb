@@ -305,21 +305,24 @@ PAINT_SHORI2:
 
             If H_Cand < 0 Then H_Cand = 0
             ' When every visible face has the same cosine, the ramp is skipped to avoid dividing
-            ' by zero. Red_B, Green_B and Blue_B then keep whatever values they held.
+            ' by zero, and the face gets the base colour.
             If (zmax_MAX - zmax_MIN) = 0 Then
                 Koutyou = 20
+                Red_B = Math.Min(255, Math.Max(0, CInt(Red_A)))
+                Green_B = Math.Min(255, Math.Max(0, CInt(Green_A)))
+                Blue_B = Math.Min(255, Math.Max(0, CInt(Blue_A)))
                 GoTo PAINT_SHORI3
             End If
             If KAN8_EXIST = 0 Then
-                ' The brightness added is H_Cand/(range)*(C_Ymax-C_Ymin). Example: H_Cand=0.5 with
-                ' a range of 0.5 adds the full 62.
-                Red_B = CInt(Red_A + (H_Cand) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
-                Green_B = CInt(Green_A + (H_Cand) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
-                Blue_B = CInt(Blue_A + (H_Cand) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
+                ' The brightness added is (H_Cand-zmax_MIN)/(range)*(C_Ymax-C_Ymin). Example:
+                ' H_Cand=0.5 with a range of 0 to 0.5 adds the full 62.
+                Red_B = CInt(Red_A + (H_Cand - zmax_MIN) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
+                Green_B = CInt(Green_A + (H_Cand - zmax_MIN) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
+                Blue_B = CInt(Blue_A + (H_Cand - zmax_MIN) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
             Else
-                Red_B = CInt(Red_A + (H_Cand) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
-                Green_B = CInt(Green_A + (H_Cand) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
-                Blue_B = CInt(Blue_A + (H_Cand) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
+                Red_B = CInt(Red_A + (H_Cand - zmax_MIN) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
+                Green_B = CInt(Green_A + (H_Cand - zmax_MIN) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
+                Blue_B = CInt(Blue_A + (H_Cand - zmax_MIN) / (zmax_MAX - zmax_MIN) * (C_Ymax - C_Ymin))
             End If
             ' Channels are clamped to 0..255, the range Color.FromArgb accepts.
             If Red_B < 0 Then Red_B = 0
@@ -382,10 +385,12 @@ PAINT_SHORI3:
                         ' Each colour mask is 0 or 1, so every channel is either 0 or Koutyou.
                         Dim mybrush As SolidBrush = New SolidBrush(Color.FromArgb(Koutyou * Red_B, Koutyou * Green_B, Koutyou * Blue_B))
                         g.FillPolygon(mybrush, POINT_TANKYU_KEN, System.Drawing.Drawing2D.FillMode.Winding)
+                        mybrush.Dispose()
                     Else
                         Dim mybrush As SolidBrush = New SolidBrush(Color.FromArgb(Red_B, Green_B, Blue_B))
 
                         g.FillPolygon(mybrush, POINT_TANKYU_KEN, System.Drawing.Drawing2D.FillMode.Winding)
+                        mybrush.Dispose()
                     End If
                 End If
 
