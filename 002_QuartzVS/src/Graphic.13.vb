@@ -315,18 +315,21 @@ Partial Public Class Graphic
                         ' zero.
                         If (mb - IMIN = 0) Then
                             FLG = 20
+                            FR = Math.Min(255, Math.Max(0, CInt(KB)))
+                            FG = Math.Min(255, Math.Max(0, CInt(B)))
+                            FB = Math.Min(255, Math.Max(0, CInt(K2)))
                         Else
                             If KAN8_EXIST = 0 Then
-                                ' The same step (PP / (mb - IMIN)) * (C_Ymax - C_Ymin) is added to
+                                ' The same step ((PP - IMIN) / (mb - IMIN)) * (C_Ymax - C_Ymin) is added to
                                 ' every channel. With defaults and a ratio of 1, red is
                                 ' CInt(182.392 + 62) = 244.
-                                FR = CInt(KB + (PP / (mb - IMIN)) * (C_Ymax - C_Ymin))
-                                FG = CInt(B + (PP / (mb - IMIN)) * (C_Ymax - C_Ymin))
-                                FB = CInt(K2 + (PP / (mb - IMIN)) * (C_Ymax - C_Ymin))
+                                FR = CInt(KB + ((PP - IMIN) / (mb - IMIN)) * (C_Ymax - C_Ymin))
+                                FG = CInt(B + ((PP - IMIN) / (mb - IMIN)) * (C_Ymax - C_Ymin))
+                                FB = CInt(K2 + ((PP - IMIN) / (mb - IMIN)) * (C_Ymax - C_Ymin))
                             Else
-                                FR = CInt(KB + (PP / (mb - IMIN)) * (C_Ymax - C_Ymin))
-                                FG = CInt(B + (PP / (mb - IMIN)) * (C_Ymax - C_Ymin))
-                                FB = CInt(K2 + (PP / (mb - IMIN)) * (C_Ymax - C_Ymin))
+                                FR = CInt(KB + ((PP - IMIN) / (mb - IMIN)) * (C_Ymax - C_Ymin))
+                                FG = CInt(B + ((PP - IMIN) / (mb - IMIN)) * (C_Ymax - C_Ymin))
+                                FB = CInt(K2 + ((PP - IMIN) / (mb - IMIN)) * (C_Ymax - C_Ymin))
                             End If
 
                             ' Color.FromArgb throws outside 0..255.
@@ -401,9 +404,11 @@ Partial Public Class Graphic
                                     ' FR, FG and FB are 0 or 1 here, so each channel is 0 or FLG.
                                     COL = New SolidBrush(System.Drawing.Color.FromArgb(FLG * FR, FLG * FG, FLG * FB))
                                     GG.FillPolygon(COL, PO, Drawing2D.FillMode.Winding)
+                                    COL.Dispose()
                                 Else
                                     COL = New SolidBrush(System.Drawing.Color.FromArgb((FR), (FG), (FB)))
                                     GG.FillPolygon(COL, PO, Drawing2D.FillMode.Winding)
+                                    COL.Dispose()
                                 End If
                             End If
 
