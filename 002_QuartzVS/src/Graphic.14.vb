@@ -102,8 +102,8 @@ Partial Public Class Graphic
             Next i
         End If
 
-        ' Both maxima start at 0, so when every z is negative the else order is used.
-        SXC_HIGH = 0 : SXC_LOW = 0
+        ' Both maxima start below any z, so negative z values are compared correctly.
+        SXC_HIGH = Double.NegativeInfinity : SXC_LOW = Double.NegativeInfinity
         For i = 1 To NC
             If (SXC_LOW < SXC_R(i, 3)) Then SXC_LOW = SXC_R(i, 3)
             If (SXC_HIGH < SXC(i, 3)) Then SXC_HIGH = SXC(i, 3)
