@@ -431,6 +431,8 @@ Partial Public Class Graphic
 
 
 
+        Objj3.Dispose()
+
         Dim mp As System.Drawing.Pen = New Pen(Color.Green, 1)
 
         NEWMURASAKI = Color.LightGreen
@@ -579,12 +581,20 @@ Partial Public Class Graphic
                                     ' ii0 = 0 and ii1 = 30, the probe is at step 35 and step 30 is
                                     ' recorded.
                                     bunpu = ii1(i, kk) + 0.1 * AL_
-                                    COL = Objj4.GetPixel(CENTER_X2 + X1 + bunpu * (X2 - X1) / AL_, CENTER_Y2 + Y1 + bunpu * (Y2 - Y1) / AL_)
+                                    Try
+                                        COL = Objj4.GetPixel(CENTER_X2 + X1 + bunpu * (X2 - X1) / AL_, CENTER_Y2 + Y1 + bunpu * (Y2 - Y1) / AL_)
+                                    Catch ex As ArgumentException
+                                        COL = NEWMURASAKI
+                                    End Try
                                     bunpu = ii1(i, kk)
                                     '色付いていれば
                                 Else
                                     bunpu = ii0(i, kk) - 0.1 * AL_
-                                    COL = Objj4.GetPixel(CENTER_X2 + X1 + bunpu * (X2 - X1) / AL_, CENTER_Y2 + Y1 + bunpu * (Y2 - Y1) / AL_)
+                                    Try
+                                        COL = Objj4.GetPixel(CENTER_X2 + X1 + bunpu * (X2 - X1) / AL_, CENTER_Y2 + Y1 + bunpu * (Y2 - Y1) / AL_)
+                                    Catch ex As ArgumentException
+                                        COL = NEWMURASAKI
+                                    End Try
                                     bunpu = ii0(i, kk)
 
                                 End If
@@ -673,7 +683,11 @@ Partial Public Class Graphic
                             ' Example: for (0,0) to (10,0), the probe for the first end is at
                             ' (-2,0). The end is stored only if that pixel is pure white.
                             AL_ = 5
-                            COL = Objj4.GetPixel(CENTER_X2 + X1 - ((X2 - X1) / AL_), CENTER_Y2 + Y1 - ((Y2 - Y1) / AL_))
+                            Try
+                                COL = Objj4.GetPixel(CENTER_X2 + X1 - ((X2 - X1) / AL_), CENTER_Y2 + Y1 - ((Y2 - Y1) / AL_))
+                            Catch ex As ArgumentException
+                                COL = NEWMURASAKI
+                            End Try
                             If COL.R = 255 And COL.G = 255 And COL.B = 255 Then   '白だったら
 
 
@@ -706,7 +720,11 @@ Partial Public Class Graphic
 
                         If cou2 = 0 Then
                             AL_ = 5
-                            COL = Objj4.GetPixel(CENTER_X2 + X2 - ((X1 - X2) / AL_), CENTER_Y2 + Y2 - ((Y1 - Y2) / AL_))
+                            Try
+                                COL = Objj4.GetPixel(CENTER_X2 + X2 - ((X1 - X2) / AL_), CENTER_Y2 + Y2 - ((Y1 - Y2) / AL_))
+                            Catch ex As ArgumentException
+                                COL = NEWMURASAKI
+                            End Try
                             If COL.R = 255 And COL.G = 255 And COL.B = 255 Then   '白だったら
                                 CHK_BB = 0
                                 If (A_CHK(NP_NP_Li(i)) > 0) Then
@@ -900,6 +918,7 @@ Partial Public Class Graphic
             Next i
             maul2.Dispose()
         End If
+        Objj4.Dispose()
     End Sub
 
 End Class
