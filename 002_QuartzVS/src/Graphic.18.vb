@@ -545,7 +545,7 @@ Partial Public Class Graphic
 								If cn_block(l_m) = 0 And (X2 - xa) ^ 2 + (Y2 - ya) ^ 2 + (Z2 - za) ^ 2 < dreieck Then
 									CN_MEM(nnext) = l_m
 									nnext = nnext + 1
-									If (xs2 - X2) ^ 2 + (ys2 - Y2) ^ 2 + (zs2 - Z2) ^ 2 < dreieck And nnext > 3 Then
+									If (xs2 - X1) ^ 2 + (ys2 - Y1) ^ 2 + (zs2 - Z1) ^ 2 < dreieck And nnext > 3 Then
 										CN_MEM(0) = L2_L(start_cn)
 										cn_block(CN_MEM(0)) = 1
 										Exit Do
