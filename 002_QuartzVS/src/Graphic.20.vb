@@ -140,6 +140,10 @@ Partial Public Class Graphic
                         C1 = Mid(TST, 5, 2)
                     End If
             End Select
+            If A1 Is Nothing Then
+                Module1.BeepB()
+                Exit Sub
+            End If
         End If
 
         '... Set Mill Indeces
@@ -161,7 +165,7 @@ Partial Public Class Graphic
         XMIL(6, 1) = 0
         XMIL(6, 2) = 0
         XMIL(6, 3) = -1
-        ' A layout matched by no Case above leaves the value Nothing, which converts to 0. Text
+        ' A layout matched by no Case above has already beeped and left. Text
         ' that is not a number throws here.
         XMIL(7, 1) = CType(A1, Integer)
         XMIL(7, 2) = CType(B1, Integer)
