@@ -164,5 +164,6 @@ Partial Public Class Graphic
         PEN_B.Dispose()
         PEN_C.Dispose()
         PEN_K.Dispose()
+        FONT_AXIS.Dispose()
     End Sub
 End Class

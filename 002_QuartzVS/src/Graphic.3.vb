@@ -599,6 +599,7 @@ Partial Public Class Graphic
             PPOINT.Y = PPOINT.Y + hei
 
         End If
+        font.Dispose()
 
     End Sub	
 

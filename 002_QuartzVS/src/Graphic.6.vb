@@ -203,6 +203,7 @@ Partial Public Class Graphic
 		G.DrawEllipse(Pens.Red, START_X + CInt((BBX + GR(Q_FROM)) * IX - Diameter / 2), START_Y + CInt((BBY + 2 - GR(P_FROM)) * IY - Diameter / 2), CInt(Diameter / 2), Diameter)
 
 		PenBlack.Dispose()
+		TextFont.Dispose()
 
 	End Sub
 End Class
