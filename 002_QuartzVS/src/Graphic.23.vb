@@ -116,7 +116,7 @@ Partial Public Class Graphic
                 End If
                 If AXI(3) < 0 Then AXI(3) = (360) + AXI(3)
 
-                If AGZ(1) + AGZ(2) = 0 Then
+                If AGZ(1) = 0 And AGZ(2) = 0 Then
                     AXI(4) = 90
                 Else
                     AXI(4) = 57.29577957855229 * Math.Atan(AGZ(3) / Math.Sqrt(AGZ(1) ^ 2 + AGZ(2) ^ 2))
@@ -135,7 +135,7 @@ Partial Public Class Graphic
                 End If
                 If AXI(3) < 0 Then AXI(3) = (360) + AXI(3)
 
-                If BGZ(1) + BGZ(2) = 0 Then
+                If BGZ(1) = 0 And BGZ(2) = 0 Then
                     AXI(4) = 90
                 Else
                     AXI(4) = 57.29577957855229 * Math.Atan(BGZ(3) / Math.Sqrt(BGZ(1) ^ 2 + BGZ(2) ^ 2))
@@ -156,7 +156,7 @@ Partial Public Class Graphic
                 End If
                 If AXI(3) < 0 Then AXI(3) = (360) + AXI(3)
 
-                If CGZ(1) + CGZ(2) = 0 Then
+                If CGZ(1) = 0 And CGZ(2) = 0 Then
                     AXI(4) = 90
                 Else
                     AXI(4) = 57.29577957855229 * Math.Atan(CGZ(3) / Math.Sqrt(CGZ(1) ^ 2 + CGZ(2) ^ 2))
@@ -368,7 +368,7 @@ Partial Public Class Graphic
                 End If
                 If AXI(3) < 0 Then AXI(3) = (360) + AXI(3)
 
-                If AGZ(1) + AGZ(2) = 0 Then
+                If AGZ(1) = 0 And AGZ(2) = 0 Then
                     AXI(4) = 90
                 Else
                     AXI(4) = 57.29577957855229 * Math.Atan(AGZ(3) / Math.Sqrt(AGZ(1) ^ 2 + AGZ(2) ^ 2))
@@ -387,7 +387,7 @@ Partial Public Class Graphic
                     AXI(3) = 57.29577957855229 * Math.Atan(BGZ(2) / BGZ(1))
                 End If
                 If AXI(3) < 0 Then AXI(3) = (360) + AXI(3)
-                If BGZ(1) + BGZ(2) = 0 Then
+                If BGZ(1) = 0 And BGZ(2) = 0 Then
                     AXI(4) = 90
                 Else
                     AXI(4) = 57.29577957855229 * Math.Atan(BGZ(3) / Math.Sqrt(BGZ(1) ^ 2 + BGZ(2) ^ 2))
@@ -405,7 +405,7 @@ Partial Public Class Graphic
                     AXI(3) = -90 + 57.29577957855229 * Math.Atan(CGZ(2) / CGZ(1))
                 End If
                 If AXI(3) < 0 Then AXI(3) = (360) + AXI(3)
-                If CGZ(1) + CGZ(2) = 0 Then
+                If CGZ(1) = 0 And CGZ(2) = 0 Then
                     AXI(4) = 90
                 Else
                     AXI(4) = 57.29577957855229 * Math.Atan(CGZ(3) / Math.Sqrt(CGZ(1) ^ 2 + CGZ(2) ^ 2))
