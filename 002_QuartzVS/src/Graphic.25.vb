@@ -388,11 +388,11 @@ Partial Public Class Graphic
                     KAKUDO = Math.Abs(Math.Atan(GAI / NAI) / RTA)
                     If Math.Atan(GAI / NAI) < 0 Then KAKUDO = 180 - KAKUDO
                 End If
-                ' Minutes within 0.01 of 60 roll into the next degree, so 60.0′ is not shown. For
+                ' Minutes that would format as 60.0 roll into the next degree, so 60.0′ is not shown. For
                 ' example, 35.9999° gives 35° and 59.994′, which becomes 36° 00.0′.
                 KDO = Int(KAKUDO)
                 KDOF = (KAKUDO - KDO) * 60
-                If (KDOF - 60) ^ 2 < 0.0001 Then
+                If Format(KDOF, "##00.0") = "60.0" Then
                     KDO = KDO + 1
                     KDOF = 0
                 End If
@@ -421,14 +421,14 @@ Partial Public Class Graphic
 
                 Else
 
-                    If Module1.AnsiLenB(NP_NAME(J)) > 4 Then
-                        MEN_LEN = Module1.AnsiLenB(NP_NAME(J))
+                    If Module1.AnsiLenB(NP_NAME(J) & "~") > 5 Then
+                        MEN_LEN = Module1.AnsiLenB(NP_NAME(J) & "~")
                     Else
                         MEN_LEN = 5
                     End If
 
-                    ' The "~" is counted in the padding but not in MEN_LEN, so a short twin name
-                    ' plus "~" still fills the 5-unit column.
+                    ' The "~" is counted in the padding, and in MEN_LEN only for long names, so a
+                    ' short twin name plus "~" still fills the 5-unit column.
                     MEN2 = VB.Left("                    ", MEN_LEN - Module1.AnsiLenB(NP_NAME(J) & "~")) & NP_NAME(J) & "~" & Trim(MEN2)
 
                 End If

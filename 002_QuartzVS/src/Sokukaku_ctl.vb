@@ -273,9 +273,9 @@ Public Class Sokukaku_ctl
                     ' The fraction of a degree becomes decimal minutes, e.g. 54.736 gives 54 and
                     ' 44.16.
                     RESER_circle = (CK3 - REASON) * 60
-                    ' Minutes within 0.01 of 60 are carried into the next degree, so 44.9999°
+                    ' Minutes that would format as 60.0 are carried into the next degree, so 44.9999°
                     ' shows as 45°00.0′ and not 44°60.0′.
-                    If Math.Abs(RESER_circle - 60) < 0.01 Then REASON = REASON + 1 : RESER_circle = 0
+                    If Format(RESER_circle, "##00.0") = "60.0" Then REASON = REASON + 1 : RESER_circle = 0
                     ' Each index is right-aligned in 3 characters in h k l order, which fits
                     ' values down to "-50".
                     MIRROR = "         " + Microsoft.VisualBasic.Right("  " + CStr(I), 3) + Microsoft.VisualBasic.Right("  " + CStr(K), 3) + Microsoft.VisualBasic.Right("  " + CStr(J), 3)
@@ -640,7 +640,7 @@ Procedure1:     Next J
         End If
         REASON = Int(CK3)
         RESER_circle = (CK3 - REASON) * 60
-        If Math.Abs(RESER_circle - 60) < 0.01 Then REASON = REASON + 1 : RESER_circle = 0
+        If Format(RESER_circle, "##00.0") = "60.0" Then REASON = REASON + 1 : RESER_circle = 0
         If CheckBox2.Checked = False Then
             ' TextBox19 shows the ①∧② angle in the same degree format as the list.
             TextBox19.Text = Microsoft.VisualBasic.Right("   " + Format(CK3, "##0.000"), 7) + "°"
@@ -756,7 +756,7 @@ Procedure1:     Next J
                     '度分秒表示のため
                     REASON = Int(CK3)
                     RESER_circle = (CK3 - REASON) * 60
-                    If Math.Abs(RESER_circle - 60) < 0.01 Then REASON = REASON + 1 : RESER_circle = 0
+                    If Format(RESER_circle, "##00.0") = "60.0" Then REASON = REASON + 1 : RESER_circle = 0
                     MIRROR = "         " + Microsoft.VisualBasic.Right("  " + CStr(I), 3) + Microsoft.VisualBasic.Right("  " + CStr(K), 3) + Microsoft.VisualBasic.Right("  " + CStr(J), 3)
                     '度分秒表示のとき
                     If CheckBox2.Checked = False Then

@@ -139,6 +139,11 @@ Public Class GraphicTests
         Assert.NotEqual(a, Gif())
         Key(Keys.S)
         Assert.Equal(0, TWIN_NP_NOT_DRAW)
+        ' M lists the twin's angles also when a face name is five units or longer.
+        For j As Integer = 1 To NP : NP_NAME(j) = "abcde" : Next
+        Key(Keys.M)
+        Assert.Contains(KAN3.ListBox1.Items.Cast(Of Object), Function(o) CStr(o).Contains("abcde~"))
+        Key(Keys.Escape)
         ' Button4 opens the print preview, which draws the page; closing it restores the screen.
         Dim shown As Boolean
         Dim closer As New Timer With {.Interval = 300, .Enabled = True}
