@@ -143,14 +143,14 @@ Partial Public Class Graphic
             ' Corners at exactly (0,0,0) are never listed.
             If XC(N5, 1) <> 0 Or XC(N5, 2) <> 0 Or XC(N5, 3) <> 0 Then
                 N21 = 0
-                ' Counts matches including the corner itself and stops at two, since only
+                ' Counts matches up to and including the corner itself and stops at two, since only
                 ' uniqueness matters.
-                For N211 = 1 To NC
+                For N211 = 1 To N5
                     If XC(N5, 1) = XC(N211, 1) And XC(N5, 2) = XC(N211, 2) And XC(N5, 3) = XC(N211, 3) Then N21 = N21 + 1
                     If N21 >= 2 Then Exit For
                 Next
-                ' A corner is listed only if no other index has exactly the same coordinates;
-                ' every copy of a repeated corner is left out.
+                ' A corner is listed only if no earlier index has exactly the same coordinates;
+                ' a repeated corner is listed once, under its first index.
                 If N21 = 1 Then
                     ListBox1.Items.Add(L2)
                 End If
