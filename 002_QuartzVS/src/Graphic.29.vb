@@ -116,7 +116,6 @@ Partial Public Class Graphic
                 PX.X = 0
                 PX.Y = PX.Y + 20
                 Ob.DrawString(CStr(TH), F, Brushes.Violet, PX)
-                Stop
             End If
         Next I
 
