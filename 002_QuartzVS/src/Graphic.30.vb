@@ -389,6 +389,7 @@ Partial Public Class Graphic
                         If (PVALUE_MODE = 1) Then
                             myBrush = New System.Drawing.SolidBrush(Color.FromArgb(PVALUE * PVALUE1, PVALUE * PVALUE2, PVALUE * PVALUE3))
                             Obj1.FillPolygon(myBrush, P1x, System.Drawing.Drawing2D.FillMode.Winding)
+                            myBrush.Dispose()
                         End If
 
                         ' The outline is drawn after the fill so it stays visible.
