@@ -252,7 +252,7 @@ Partial Public Class Graphic
 		If DT <> 0 Then '2011-08-26
 			' With the defaults 100, 100 and 2 this is one step. Going from 100 to 120 by 2 gives
 			' 11.
-			NGC = ((TM - TI + 0.0001) / DT) + 1
+			NGC = Fix(((TM - TI + 0.0001) / DT) + 1)
 			pfx = ""
 		End If
 		'==========================================

@@ -9,7 +9,7 @@ Partial Public Class Graphic
             ' Number of time steps from TI to TM inclusive; the 0.0001 keeps a float result just
             ' under a whole number from losing the last step. Example: TI=0, TM=10, DT=2.5 gives
             ' 10.0001/2.5+1 = 5.00004, so 5 steps.
-            NGC = CType((TM - TI + 0.0001) / DT + 1, Integer)
+            NGC = CType(Fix((TM - TI + 0.0001) / DT + 1), Integer)
         End If
         For NG = 1 To NGC
             For NPG = 1 To NP

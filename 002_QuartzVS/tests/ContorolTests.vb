@@ -114,6 +114,12 @@ Public Class ContorolTests
         Load("quartz.txt")
         Assert.Equal(10, NGC)
         Assert.Equal(18, NP_SUM)
+        ' By 20 the last step is 90, not 110 past End.
+        Dim p As String = IO.Path.Combine(IO.Path.GetTempPath(), "quartz20.txt")
+        Dim sjis As Text.Encoding = Text.Encoding.GetEncoding(932)
+        IO.File.WriteAllText(p, IO.File.ReadAllText(IO.Path.Combine(DataDir, "quartz.txt"), sjis).Replace("TIME_Pitch = 10", "TIME_Pitch = 20"), sjis)
+        Load(p)
+        Assert.Equal(5, NGC)
     End Sub
 
 End Class
