@@ -275,6 +275,12 @@ Partial Public Class Graphic
                                     If Z11 ^ 2 < EPS2 And Z22 ^ 2 < EPS2 Then
                                         TgetZ = TgetX
                                     End If
+                                    If Y11 ^ 2 < EPS2 And Y22 ^ 2 < EPS2 Then
+                                        TgetY = TgetZ
+                                    End If
+                                    If X11 ^ 2 < EPS2 And X22 ^ 2 < EPS2 Then
+                                        TgetX = TgetY
+                                    End If
 
                                     ' The first match opens group number ik1, and later matches
                                     ' join only while still ungrouped. syotaichk_cnt counts the
@@ -342,6 +348,12 @@ Partial Public Class Graphic
                                     End If
                                     If Z11 ^ 2 < EPS2 And Z22 ^ 2 < EPS2 Then
                                         TgetZ = TgetX
+                                    End If
+                                    If Y11 ^ 2 < EPS2 And Y22 ^ 2 < EPS2 Then
+                                        TgetY = TgetZ
+                                    End If
+                                    If X11 ^ 2 < EPS2 And X22 ^ 2 < EPS2 Then
+                                        TgetX = TgetY
                                     End If
 
                                     If (TgetX - TgetY) ^ 2 < EPS2 And (TgetX - TgetZ) ^ 2 < EPS2 Then
