@@ -335,6 +335,8 @@ Partial Public Class Graphic
                 End If
             End If
             If VMODE_3D = 4 Or VMODE_3D = 8 Then
+                Poin1.X = (C_X + XAVE(i)) - 200 / WY
+                Poin1.Y = (C_Y + YAVE(i)) - 100 / WY
                 dc2.DrawString(CStr(i), fnt, System.Drawing.Brushes.Blue, Poin1)
             End If
 LST03:
