@@ -264,7 +264,8 @@ Partial Public Class Make_Cristal
     Private Sub ListBox1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ListBox1.Click
         Dim K As Object
         Dim ZST As Object
-        ' Clicking with no item selected gives SelectedIndex -1, and reading that item throws.
+        ' Clicking with no item selected gives SelectedIndex -1, and the click is ignored.
+        If ListBox1.SelectedIndex < 0 Then Exit Sub
         ZST = ListBox1.Items(ListBox1.SelectedIndex)
         If InStr(ZST, ":") <> 0 Then
             K = InStr(ZST, ":")

@@ -282,6 +282,8 @@ Public Class MakeCristalTests
             Assert.Equal("", CLASS_F8)
             Assert.False(f.CheckBox94.Checked)
             Assert.Equal({"1", "1", "1", "90"}, {f.TextBox10.Text, f.TextBox11.Text, f.TextBox12.Text, f.TextBox7.Text})
+            Assert.DoesNotContain(f.ListBox1.Items.Cast(Of String)(), Function(s) s.Contains("面"))   ' no form is listed
+            Handler(f, "ListBox1_Click", f, EventArgs.Empty)                ' a click with nothing selected
         Finally
             Leave(f)
         End Try
