@@ -19,8 +19,9 @@ Partial Public Class Make_Cristal
 
         strSQL_SAKUSEI()
         Button4.Text = "検索中"
+        Dim rs As DAO.Recordset = Nothing
         Try
-            Dim rs As DAO.Recordset = DBSg.OpenRecordset(strSQL, DAO.RecordsetTypeEnum.dbOpenSnapshot)
+            rs = DBSg.OpenRecordset(strSQL, DAO.RecordsetTypeEnum.dbOpenSnapshot)
             iiro = 0
             id = 0
             stop_flg = 0
@@ -198,6 +199,10 @@ Partial Public Class Make_Cristal
             ' keeping the rows listed so far.
             MsgBox("入力したＳＱＬに誤りがあります" & vbCr & Err.Description)
 
+        Finally
+            If rs IsNot Nothing Then
+                rs.Close()
+            End If
         End Try
         '列ヘッダークリックイベントを処理するオブジェクトを作成
         listViewItemSorter = New ListViewItemComparer()

@@ -1,5 +1,5 @@
 ' Stand-in for Microsoft DAO (Data Access Objects, the COM library of the Jet engine) with only the
-' members QuartzVS calls: DBEngine.OpenDatabase, Database.OpenRecordset/Close, Recordset.EOF/MoveNext/
+' members QuartzVS calls: DBEngine.OpenDatabase, Database.OpenRecordset/Close, Recordset.EOF/MoveNext/Close/
 ' Fields(name).Value. The work is handed to SQLite through Mono.Data.Sqlite: the database file is an
 ' SQLite file, and the caller's Jet SQL is run after JetSql turns Jet's dialect into SQLite's.
 
@@ -102,6 +102,10 @@ Public Class Recordset
 
     Public Sub MoveNext()
         pos += 1
+    End Sub
+
+    Public Sub Close()
+        rows.Clear()
     End Sub
 
     ''' <summary>The field of the current row by name; an empty value reads as DBNull.</summary>
