@@ -206,8 +206,9 @@ Partial Public Class Make_Cristal
                 NM = NP_NAME_F8(j) : hk = j
             End If
         Next j
-        ' When NP_F8 is 0 this still adds one line built from index 1, with a count of (0-1)+1=0.
-        ListBox1.Items.Add(NM + "   : " + VB.Right("   " & (NP_F8 - hk) + 1, 3) + "面" + " / 代表面 = " + hk0) : ListBox1.Items.Add("")
+        ' When NP_F8 is 0 no form line is added, only the blank line.
+        If NP_F8 > 0 Then ListBox1.Items.Add(NM + "   : " + VB.Right("   " & (NP_F8 - hk) + 1, 3) + "面" + " / 代表面 = " + hk0)
+        ListBox1.Items.Add("")
     End Sub
 
 
