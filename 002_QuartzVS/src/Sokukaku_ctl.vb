@@ -318,6 +318,7 @@ Procedure1:     Next J
         Dim SAR(3) As Single
         '偏差計算
         If TextBox8.Text <> "" Then MAXIDX = CInt(TextBox8.Text) Else Call BeepB() : Exit Sub
+        If MAXIDX > 50 Then Call BeepB() : Exit Sub
         ' All three index boxes must be filled. The lattice boxes are not checked here, and CSng
         ' throws on empty text.
         If TextBox2.Text = "" Or TextBox18.Text = "" Or TextBox20.Text = "" Then Call BeepB() : Exit Sub

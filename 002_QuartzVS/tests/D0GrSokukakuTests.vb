@@ -234,6 +234,10 @@ Public Class D0GrSokukakuTests
             s.TextBox2.Text = "100" : s.TextBox18.Text = "12" : s.TextBox20.Text = "100"
             s.Button2.PerformClick()
             Assert.Equal("NaN°", s.TextBox19.Text.Trim())
+            ' The second computation keeps the index limit of 50 too.
+            s.TextBox18.Text = "011" : s.TextBox8.Text = "51"
+            s.Button2.PerformClick()
+            Assert.Equal("NaN°", s.TextBox19.Text.Trim())
         Finally
             s.Close()
         End Try
