@@ -578,22 +578,22 @@ Partial Public Class Form1
 						Loop Until MP > NOL_MAX(NO)
 						MP = MP - 1
 						k = CN_MEM(0) ' 50G1
-						X1 = SXC(k, 1)
-						Y1 = SXC(k, 2)
-						Z1 = SXC(k, 3)
+						X1 = SXC_R(k, 1)
+						Y1 = SXC_R(k, 2)
+						Z1 = SXC_R(k, 3)
 						k = CN_MEM(1) ' 50G2
-						X2 = SXC(k, 1)
-						Y2 = SXC(k, 2)
-						Z2 = SXC(k, 3)
+						X2 = SXC_R(k, 1)
+						Y2 = SXC_R(k, 2)
+						Z2 = SXC_R(k, 3)
 						'97D ここで接地面の法線ベクトルの向きを直す
 						k = CN_MEM(1)
-						XC1 = SXC(k, 1)
-						YC1 = SXC(k, 2)
-						ZC1 = SXC(k, 3)
+						XC1 = SXC_R(k, 1)
+						YC1 = SXC_R(k, 2)
+						ZC1 = SXC_R(k, 3)
 						k = CN_MEM(2)
-						XC2 = SXC(k, 1)
-						YC2 = SXC(k, 2)
-						ZC2 = SXC(k, 3)
+						XC2 = SXC_R(k, 1)
+						YC2 = SXC_R(k, 2)
+						ZC2 = SXC_R(k, 3)
 						H1(NO, 1) = X2
 						H1(NO, 2) = Y2
 						H1(NO, 3) = Z2
@@ -640,9 +640,9 @@ Partial Public Class Form1
 							Z2 = SXC_R(k, 3) * REDUCE
 							objWriter2.Write("    facet normal  " & CSng(DD(NO, 1) * REDUCE) & "  " & CSng(DD(NO, 2) * REDUCE) & "  " & CSng(DD(NO, 3) * REDUCE) & Chr(13) & Chr(10)) '１ライン書き込み
 							objWriter2.Write("        outer loop" & Chr(13) & Chr(10))
-							objWriter2.Write("            vertex  " & CSng(XC1) & "  " & CSng(YC1) & "  " & CSng(ZC1) & Chr(13) & Chr(10)) '１ライン書き込み
-							objWriter2.Write("            vertex  " & CSng(X1) & "  " & CSng(Y1) & "  " & CSng(Z1) & Chr(13) & Chr(10)) '１ライン書き込み
-							objWriter2.Write("            vertex  " & CSng(X2) & "  " & CSng(Y2) & "  " & CSng(Z2) & Chr(13) & Chr(10)) '１ライン書き込み
+							objWriter2.Write("            vertex  " & CSng(XC1 - NC_x_sabun) & "  " & CSng(YC1 - NC_y_sabun) & "  " & CSng(ZC1 - NC_z_sabun) & Chr(13) & Chr(10)) '１ライン書き込み
+							objWriter2.Write("            vertex  " & CSng(X1 - NC_x_sabun) & "  " & CSng(Y1 - NC_y_sabun) & "  " & CSng(Z1 - NC_z_sabun) & Chr(13) & Chr(10)) '１ライン書き込み
+							objWriter2.Write("            vertex  " & CSng(X2 - NC_x_sabun) & "  " & CSng(Y2 - NC_y_sabun) & "  " & CSng(Z2 - NC_z_sabun) & Chr(13) & Chr(10)) '１ライン書き込み
 							objWriter2.Write("        endloop" & Chr(13) & Chr(10))
 							objWriter2.Write("    endfacet" & Chr(13) & Chr(10))
 						Loop Until p >= MP - 2

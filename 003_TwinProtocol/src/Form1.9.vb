@@ -606,24 +606,24 @@ Partial Public Class Form1
 						'2004/01/01 end
 						
 						CN = CN_MEM(0)
-						' The winding for the second body is decided from SXC, while the
-						' coordinates written come from SXC_R with no NC offset.
-						X1 = SXC(CN, 1)
-						Y1 = SXC(CN, 2)
-						Z1 = SXC(CN, 3)
+						' The winding for the second body is decided from SXC_R, the
+						' coordinates written, which lose the NC offset as the first body's do.
+						X1 = SXC_R(CN, 1)
+						Y1 = SXC_R(CN, 2)
+						Z1 = SXC_R(CN, 3)
 						CN = CN_MEM(1)
-						X2 = SXC(CN, 1)
-						Y2 = SXC(CN, 2)
-						Z2 = SXC(CN, 3)
+						X2 = SXC_R(CN, 1)
+						Y2 = SXC_R(CN, 2)
+						Z2 = SXC_R(CN, 3)
 						
 						CN = CN_MEM(1)
-						X3 = SXC(CN, 1)
-						Y3 = SXC(CN, 2)
-						Z3 = SXC(CN, 3)
+						X3 = SXC_R(CN, 1)
+						Y3 = SXC_R(CN, 2)
+						Z3 = SXC_R(CN, 3)
 						CN = CN_MEM(2)
-						X4 = SXC(CN, 1)
-						Y4 = SXC(CN, 2)
-						Z4 = SXC(CN, 3)
+						X4 = SXC_R(CN, 1)
+						Y4 = SXC_R(CN, 2)
+						Z4 = SXC_R(CN, 3)
 						
 						H1(ii, 1) = X2
 						H1(ii, 2) = Y2
@@ -678,9 +678,9 @@ Partial Public Class Form1
 							
 							objstl.Write("    facet normal  " & CSng(xHH2(ii, 1) * D_L) & "  " & CSng(xHH2(ii, 2) * D_L) & "  " & CSng(xHH2(ii, 3) * D_L) & vbCrLf)
 							objstl.Write("        outer loop" & vbCrLf)
-							objstl.Write("            vertex  " & CSng(X3) & "  " & CSng(Y3) & "  " & CSng(Z3) & vbCrLf)
-							objstl.Write("            vertex  " & CSng(X1) & "  " & CSng(Y1) & "  " & CSng(Z1) & vbCrLf)
-							objstl.Write("            vertex  " & CSng(X2) & "  " & CSng(Y2) & "  " & CSng(Z2) & vbCrLf)
+							objstl.Write("            vertex  " & CSng(X3 - NC_x_sabun) & "  " & CSng(Y3 - NC_y_sabun) & "  " & CSng(Z3 - NC_z_sabun) & vbCrLf)
+							objstl.Write("            vertex  " & CSng(X1 - NC_x_sabun) & "  " & CSng(Y1 - NC_y_sabun) & "  " & CSng(Z1 - NC_z_sabun) & vbCrLf)
+							objstl.Write("            vertex  " & CSng(X2 - NC_x_sabun) & "  " & CSng(Y2 - NC_y_sabun) & "  " & CSng(Z2 - NC_z_sabun) & vbCrLf)
 							objstl.Write("        endloop" & vbCrLf)
 							objstl.Write("    endfacet" & vbCrLf)
 						Loop Until CC >= KP - 2
