@@ -191,10 +191,13 @@ Partial Public Class Form1
             C_X = PictureBox1.Width / 2
             C_Y = PictureBox1.Height / 2
 
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = New Bitmap(PictureBox1.Width, PictureBox1.Height)
-            Dim g As Graphics = Graphics.FromImage(PictureBox1.Image)
-            g.FillRectangle(Brushes.White, 0, 0, PictureBox1.Width, PictureBox1.Height)
-            SUB_DRAW(g)
+            If oldImage IsNot Nothing Then oldImage.Dispose()
+            Using g As Graphics = Graphics.FromImage(PictureBox1.Image)
+                g.FillRectangle(Brushes.White, 0, 0, PictureBox1.Width, PictureBox1.Height)
+                SUB_DRAW(g)
+            End Using
             PictureBox1.Invalidate()
         Else
             'INSATU
@@ -214,6 +217,8 @@ Partial Public Class Form1
             ' ShowDialog blocks until the preview closes, so ON_DRAW stays 1 meanwhile and redraw
             ' requests are dropped. Printing from the preview runs pd_PrintPage again.
             PreviewForm.ShowDialog()
+            PreviewForm.Dispose()
+            Doc.Dispose()
         End If
 
         ON_DRAW = 0
