@@ -300,6 +300,7 @@ skip_k0333:
                     ybr = New SolidBrush(Color.FromArgb(x4a, CInt(124), CInt(205), CInt(124)))
                     g.FillPolygon(ybr, iro_points, System.Drawing.Drawing2D.FillMode.Winding)
                 End If
+                ybr.Dispose()
             End If
 
 
@@ -353,6 +354,7 @@ skip_k03334:
         Next i
 
         f1.Dispose()
+        ff1.Dispose()
 
 
         f2 = New System.Drawing.Pen(System.Drawing.Color.HotPink, 3)
@@ -430,30 +432,33 @@ skip_k0331:
 
         fp_bb.Dispose()
         fp2_bb.Dispose()
+        gr_bb.Dispose()
 
 
+        Dim old_bb As System.Drawing.Image = pic0.Image
         pic0.Image = im_bb
+        If old_bb IsNot Nothing Then old_bb.Dispose()
         pic0.Refresh()
 
 
-        ' The text must be an integer vertex index within XC. Coordinates come from XC rather than
+        ' Only text that is an integer vertex index within XC is shown. Coordinates come from XC rather than
         ' SXC and are shown to three decimals.
-        If TextBox2.Text <> "" Then
-            a = CInt(TextBox2.Text)
+        If Integer.TryParse(TextBox2.Text, x1a) AndAlso x1a >= 0 AndAlso x1a <= XC.GetUpperBound(0) Then
+            a = x1a
             TextBox8.Text = VB.Format(XC(a, 1), "0.000")
             TextBox14.Text = VB.Format(XC(a, 2), "0.000")
             TextBox20.Text = VB.Format(XC(a, 3), "0.000")
         End If
 
-        If TextBox3.Text <> "" Then
-            a = CInt(TextBox3.Text)
+        If Integer.TryParse(TextBox3.Text, x1a) AndAlso x1a >= 0 AndAlso x1a <= XC.GetUpperBound(0) Then
+            a = x1a
             TextBox9.Text = VB.Format(XC(a, 1), "0.000")
             TextBox15.Text = VB.Format(XC(a, 2), "0.000")
             TextBox21.Text = VB.Format(XC(a, 3), "0.000")
         End If
 
-        If TextBox4.Text <> "" Then
-            a = CInt(TextBox4.Text)
+        If Integer.TryParse(TextBox4.Text, x1a) AndAlso x1a >= 0 AndAlso x1a <= XC.GetUpperBound(0) Then
+            a = x1a
             TextBox10.Text = VB.Format(XC(a, 1), "0.000")
             TextBox16.Text = VB.Format(XC(a, 2), "0.000")
             TextBox22.Text = VB.Format(XC(a, 3), "0.000")
