@@ -410,6 +410,7 @@ Partial Public Class Form1
         Pen2.Dispose()
         Pen3.Dispose()
         Pen4.Dispose()
+        MozFont.Dispose()
 
     End Sub
 
