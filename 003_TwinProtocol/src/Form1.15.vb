@@ -217,6 +217,8 @@ Partial Public Class Form1
         End If
 
         RedPen.Dispose()
+        BluePen.Dispose()
+        g.Dispose()
         pic0.Image = bmp : pic0.Refresh()
         ' The boxes are never cleared here, so once all three are filled every further click runs
         ' NPSearch again.
