@@ -43,8 +43,9 @@ Partial Public Class Form1
         DXC9 = (X12 - VX) ^ 2 + (Y12 - VY) ^ 2 + (Z12 - VZ) ^ 2
 
         ' Flips the normal so it points away from the origin as seen from the reference point.
+        ' When the plane passes through the origin, the first nonzero component is made positive.
         ' Faces get the same test, so faces pointing the opposite way do not match.
-        If DXC < DXC9 Then
+        If DXC < DXC9 Or (DXC = DXC9 And (VX < 0 Or (VX = 0 And (VY < 0 Or (VY = 0 And VZ < 0))))) Then
             VZ = -VZ
             VY = -VY
             VX = -VX
@@ -156,7 +157,7 @@ Partial Public Class Form1
             DXC = (H1(NPK, 1) + H2(NPK, 1)) ^ 2 + (H1(NPK, 2) + H2(NPK, 2)) ^ 2 + (H1(NPK, 3) + H2(NPK, 3)) ^ 2
             DXC9 = (H1(NPK, 1) - H2(NPK, 1)) ^ 2 + (H1(NPK, 2) - H2(NPK, 2)) ^ 2 + (H1(NPK, 3) - H2(NPK, 3)) ^ 2
 
-            If DXC < DXC9 Then
+            If DXC < DXC9 Or (DXC = DXC9 And (H2(NPK, 1) < 0 Or (H2(NPK, 1) = 0 And (H2(NPK, 2) < 0 Or (H2(NPK, 2) = 0 And H2(NPK, 3) < 0))))) Then
                 H2(NPK, 3) = -H2(NPK, 3)
                 H2(NPK, 2) = -H2(NPK, 2)
                 H2(NPK, 1) = -H2(NPK, 1)

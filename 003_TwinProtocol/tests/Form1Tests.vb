@@ -102,6 +102,18 @@ Public Class Form1Tests
         Run(Sub()
                 Drop(WriteBinary("cube_bin.stl", Cube(5, 5)))
                 Dim f As Form1 = Editor()
+                ' The face x = 0 lies in a plane through the origin: it is listed, the same way
+                ' whichever way round its nodes are entered.
+                Dim k As Integer = Enumerable.Range(1, NP).First(Function(i) VH(i, 1) < -0.5)
+                Dim n As Integer() = {L1(NOL(k, 1)), L2(NOL(k, 1)), L2(NOL(k, 2))}
+                Dim listed As New List(Of String)
+                For Each o As Integer() In {n, n.Reverse().ToArray()}
+                    f.TextBox2.Text = o(0) : f.TextBox3.Text = o(1) : f.TextBox4.Text = o(2)
+                    f.NPSearch()
+                    listed.Add(f.TextBox5.Text)
+                Next
+                Assert.Contains("[" & k & "]", listed(0))
+                Assert.Equal(listed(0), listed(1))
                 f.RadioButton22.Checked = True
                 f.Button21.PerformClick() : f.Button21.PerformClick() : f.Button27.PerformClick() : f.Button23.PerformClick()
                 Assert.Equal({2.0, 12.0}, Span(1)) : Assert.Equal({1.0, 11.0}, Span(2)) : Assert.Equal({1.0, 11.0}, Span(3))
@@ -109,6 +121,9 @@ Public Class Form1Tests
                 For ax As Integer = 1 To 3
                     Assert.Equal({-5.0, 5.0}, Span(ax))
                 Next
+                f.TextBox2.Text = "x"
+                f.Button15.PerformClick()                      ' not a node: nothing moves
+                Assert.Equal({-5.0, 5.0}, Span(1))
                 f.TextBox2.Text = "1"
                 f.Button15.PerformClick()
                 Assert.Equal({0.0, 0.0, 0.0}, {XC(1, 1), XC(1, 2), XC(1, 3)})
