@@ -32,7 +32,10 @@ Partial Public Class Form1
             y_max = MouseDown_Y
         End If
         q_g.DrawRectangle(q_p, CSng(x_min), CSng(y_min), CSng(x_max - x_min), CSng(y_max - y_min))
+        q_g.Dispose()
+        Dim q_old As Image = pic0.Image
         pic0.Image = q_bmp
+        If q_old IsNot Nothing Then q_old.Dispose()
         pic0.Refresh()
         q_p.Dispose()
         TextBox5.Text = ""
