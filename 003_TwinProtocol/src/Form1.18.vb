@@ -377,7 +377,7 @@ Partial Public Class Form1
             AXI(3) = 360 + AXI(3)
         End If
 
-        If CGZ(1) + CGZ(2) = 0 Then 'X=Y=0のとき(Z軸上にあるときzの有無で決定)
+        If CGZ(1) = 0 And CGZ(2) = 0 Then 'X=Y=0のとき(Z軸上にあるときzの有無で決定)
             AXI(4) = 90
         Else
 
