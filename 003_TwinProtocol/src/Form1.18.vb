@@ -6,9 +6,9 @@ Partial Public Class Form1
         knum = 0
         Dim NP3
         ' TextBox5 is read as "[k]...". For "[12][5]" the first "]" is at position 4, and Mid of
-        ' "[12" from 2 gives 12. A non-numeric entry makes CInt throw.
+        ' "[12" from 2 gives 12. A non-numeric entry leaves knum at 0.
         NP3 = InStr(TextBox5.Text, "]")
-        If NP3 > 2 Then
+        If NP3 > 2 AndAlso IsNumeric(Mid(Microsoft.VisualBasic.Left(TextBox5.Text, NP3 - 1), 2)) Then
             knum = CInt(Mid(Microsoft.VisualBasic.Left(TextBox5.Text, NP3 - 1), 2))
 
         End If

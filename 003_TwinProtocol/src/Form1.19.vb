@@ -21,7 +21,7 @@ Partial Public Class Form1
       m = InStr(TextBox5.Text, "]")
       ' Needs at least one character between position 1 and "]". Otherwise NLT stays 0 and the
       ' range check rejects it.
-      If m > 2 Then
+      If m > 2 AndAlso IsNumeric(Mid(Strings.Left(TextBox5.Text, m - 1), 2)) Then
          NLT = CInt(Mid(Strings.Left(TextBox5.Text, m - 1), 2))
       End If
       If NP < 1 Or NLT < 1 Or NLT > NP Then
