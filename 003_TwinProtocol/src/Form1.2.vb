@@ -26,8 +26,12 @@ Partial Public Class Form1
 		LOAD_BUSY = 1
 		Button2_Click(sender, e)
 		
+		Dim oldImage As System.Drawing.Image = PictureBox1.Image
 		PictureBox1.Image = New System.Drawing.Bitmap(PictureBox1.Width, PictureBox1.Height)
-		System.Drawing.Graphics.FromImage(PictureBox1.Image).FillRectangle(System.Drawing.Brushes.White, 0, 0, PictureBox1.Width, PictureBox1.Height)
+		If oldImage IsNot Nothing Then oldImage.Dispose()
+		Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(PictureBox1.Image)
+			g.FillRectangle(System.Drawing.Brushes.White, 0, 0, PictureBox1.Width, PictureBox1.Height)
+		End Using
 		
 		For i = 1 To 10000
 			For j = 1 To 3
