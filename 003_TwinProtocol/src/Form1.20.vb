@@ -67,7 +67,11 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        mn = CInt(TextBox2.Text)
+        Dim mnv As Integer
+        If Not Integer.TryParse(TextBox2.Text, mnv) OrElse mnv < 1 OrElse mnv > NC Then
+            Exit Sub
+        End If
+        mn = mnv
         If CheckBox10.Checked = True Then
             ' Offsets are read before the loop because the loop also shifts atom mn itself. E.g.
             ' atom mn at (2,5,1) with X and Z checked gives offsets (2,0,1), so an atom at (3,3,3)
