@@ -18,6 +18,8 @@ Partial Public Class Form1
 
         Inherits PictureBox
 
+        Private lastBoxBmp As Bitmap
+
         Public Sub New()
             SetStyle(ControlStyles.SupportsTransparentBackColor, True)
         End Sub
@@ -117,7 +119,10 @@ Partial Public Class Form1
                 End If
                 g.DrawRectangle(pen, CSng(XS), CSng(YS), CSng(XL - XS), CSng(YL - YS))
                 pen.Dispose()
+                g.Dispose()
                 Form1.pic0.Image = bmp
+                If lastBoxBmp IsNot Nothing Then lastBoxBmp.Dispose()
+                lastBoxBmp = bmp
                 Form1.pic0.Refresh()
             Else
                 delta_x4 = 1.5
