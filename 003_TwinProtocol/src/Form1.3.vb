@@ -172,6 +172,7 @@ Partial Public Class Form1
         ' length-100 normal is written with length 50.
         scale = 20 / maxAll
 
+        Try
         Dim sw As New System.IO.StreamWriter _
             (FDN, False, System.Text.Encoding.GetEncoding(932))
         Dim FDNX As Object = InStrRev(FDN, "\")
@@ -259,6 +260,7 @@ N1:
         Next
         sw.Write("endsolid" & vbCrLf)
         sw.Close()
+        Finally
 
         ' This uses the same 1 to maxPt range as the first pass, so every mirrored point returns
         ' to its original value.
@@ -266,6 +268,7 @@ N1:
             SXC(face, 1) = -SXC(face, 1)
             SXC(face, 3) = -SXC(face, 3)
         Next
+        End Try
 
     End Sub
 

@@ -268,6 +268,7 @@ Partial Public Class Form1
             ' length-100 normal into length 10. Vertices are divided by Ak instead.
             rr = 20 / MaxX
 
+            Try
             Dim Ob As StreamWriter = New StreamWriter(Ret, False, System.Text.Encoding.GetEncoding(932))
             Ps1 = InStrRev(Ret, IO.Path.DirectorySeparatorChar)
 
@@ -397,6 +398,7 @@ Partial Public Class Form1
 
             Ob.Write("endsolid" & vbCrLf)
             Ob.Close()
+            Finally
 
             ' Undoes the flip, and must run before MenuItem3_Click so that handler sees the
             ' restored coordinates.
@@ -404,6 +406,7 @@ Partial Public Class Form1
                 SXC(i1, 1) = -SXC(i1, 1)
                 SXC(i1, 3) = -SXC(i1, 3)
             Next
+            End Try
 
             MenuItem3_Click(sender, e)
         End If
