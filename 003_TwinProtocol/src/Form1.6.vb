@@ -183,6 +183,8 @@ Partial Public Class Form1
             Wr = New StreamWriter(FDN, False, System.Text.Encoding.GetEncoding(932))
             i_Renamed = InStrRev(FDN, IO.Path.DirectorySeparatorChar)
             Wr.Write("solid stl data" + vbCrLf)
+            Me.Enabled = False
+            Try
             For i_Renamed = 1 To NP
                 ' Keeps the form responsive and shows progress during long exports.
                 Application.DoEvents()
@@ -274,6 +276,9 @@ Partial Public Class Form1
                 Wr.Write("        endloop" + vbCrLf)
                 Wr.Write("    endfacet" + vbCrLf)
             Next i_Renamed
+            Finally
+                Me.Enabled = True
+            End Try
 
             Wr.Write("endsolid" + vbCrLf)
             Wr.Close()
