@@ -45,6 +45,7 @@ Partial Public Class Form1
         flg_vectol = 0
         ' Code page 932 is Shift-JIS.
         sread = New System.IO.StreamReader(FDN, System.Text.Encoding.GetEncoding(932))
+        Try
         NST = 10000
 
         n = 1
@@ -69,7 +70,7 @@ Partial Public Class Form1
                 ' Every 20 facets the form gets to process events and show the count.
                 If NHEAD Mod 20 = 0 Then Application.DoEvents()
                 ' Reading stops once NP passes 10000, and that facet's values are not stored.
-                If NP > NST Then Exit Do
+                If NP > NST Then NP = NST : Exit Do
 
                 p3 = InStr(LL, "facet normal")
                 ' 12 is the length of "facet normal"; the rest splits at spaces, so "0 0 1" gives
@@ -173,7 +174,9 @@ Partial Public Class Form1
 
         NP_NOW = NP
 
-        sread.Close()
+        Finally
+            sread.Close()
+        End Try
 
         ' Normals count as present only when all three parts of the first facet's normal are
         ' nonzero; a first normal of 0 0 1 leaves the flag at 0.
