@@ -15,8 +15,10 @@ Partial Public Class Form1
         Dim fs As FileStream
 
         fs = New FileStream(FDN, FileMode.Open, FileAccess.Read)
+        Dim FILE_LEN As Long = fs.Length
+        fs.Close()
 
-        If CInt(fs.Length) > 100000000 Then
+        If FILE_LEN > 100000000 Then
 
             BeepB()
             MsgBox("ファイルサイズが１００ＭＢを超えています")
@@ -87,6 +89,7 @@ Partial Public Class Form1
                 End If
 
                 If STOP_FLG = 1 Then
+                    NP = NP - 1
                     Exit For
                 End If
 

@@ -287,7 +287,8 @@ Public Class Form1Tests
                 OnTick = Sub() f.Button1.PerformClick()
                 Drop(p)
                 OnTick = Nothing
-                Assert.InRange(NP, 1, tris.Count - 1)
+                Assert.InRange(NP, 0, tris.Count - 1)
+                Assert.Equal(0, NP Mod 1000)    ' the stop lands before record NP is stored
             End Sub)
     End Sub
 
