@@ -274,7 +274,7 @@ Partial Public Class Form1
 						X2 = SXC(k, 1) * REDUCE
 						Y2 = SXC(k, 2) * REDUCE
 						Z2 = SXC(k, 3) * REDUCE
-						objWriter1.Write("    facet normal  " & CSng(H2(NO, 1) * REDUCE) & "  " & CSng(H2(NO, 2) * REDUCE) & "  " & CSng(H2(NO, 3) * REDUCE) & Chr(13) & Chr(10)) '１ライン書き込み
+						objWriter1.Write("    facet normal  " & CSng(-H2(NO, 1) * REDUCE) & "  " & CSng(-H2(NO, 2) * REDUCE) & "  " & CSng(-H2(NO, 3) * REDUCE) & Chr(13) & Chr(10)) '１ライン書き込み
 						objWriter1.Write("        outer loop" & Chr(13) & Chr(10))
 						objWriter1.Write("            vertex  " & CSng(XC1 - NC_x_sabun) & "  " & CSng(YC1 - NC_y_sabun) & "  " & CSng(ZC1 - NC_z_sabun) & Chr(13) & Chr(10)) '１ライン書き込み
 						objWriter1.Write("            vertex  " & CSng(X1 - NC_x_sabun) & "  " & CSng(Y1 - NC_y_sabun) & "  " & CSng(Z1 - NC_z_sabun) & Chr(13) & Chr(10)) '１ライン書き込み
@@ -449,7 +449,7 @@ Partial Public Class Form1
 							X2 = SXC_R(k, 1) * REDUCE
 							Y2 = SXC_R(k, 2) * REDUCE
 							Z2 = SXC_R(k, 3) * REDUCE
-							objWriter2.Write("    facet normal  " & CSng(H2(NO, 1) * REDUCE) & "  " & CSng(H2(NO, 2) * REDUCE) & "  " & CSng(H2(NO, 3) * REDUCE) & Chr(13) & Chr(10)) '１ライン書き込み
+							objWriter2.Write("    facet normal  " & CSng(-H2(NO, 1) * REDUCE) & "  " & CSng(-H2(NO, 2) * REDUCE) & "  " & CSng(-H2(NO, 3) * REDUCE) & Chr(13) & Chr(10)) '１ライン書き込み
 							objWriter2.Write("        outer loop" & Chr(13) & Chr(10))
 							objWriter2.Write("            vertex  " & CSng(XC1 - NC_x_sabun) & "  " & CSng(YC1 - NC_y_sabun) & "  " & CSng(ZC1 - NC_z_sabun) & Chr(13) & Chr(10)) '１ライン書き込み
 							objWriter2.Write("            vertex  " & CSng(X1 - NC_x_sabun) & "  " & CSng(Y1 - NC_y_sabun) & "  " & CSng(Z1 - NC_z_sabun) & Chr(13) & Chr(10)) '１ライン書き込み

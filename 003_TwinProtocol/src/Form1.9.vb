@@ -290,9 +290,9 @@ Partial Public Class Form1
 						Y2 = SXC(CN, 2) * D_L
 						Z2 = SXC(CN, 3) * D_L
 						
-						' The normal is written with the same D_L scale as the vertices, not as a
-						' unit vector.
-						objstl.Write("    facet normal  " & CSng(H2(ii, 1) * D_L) & "  " & CSng(H2(ii, 2) * D_L) & "  " & CSng(H2(ii, 3) * D_L) & vbCrLf)
+						' The normal is written negated, the way the fan winds, and with the same D_L
+						' scale as the vertices, not as a unit vector.
+						objstl.Write("    facet normal  " & CSng(-H2(ii, 1) * D_L) & "  " & CSng(-H2(ii, 2) * D_L) & "  " & CSng(-H2(ii, 3) * D_L) & vbCrLf)
 						objstl.Write("        outer loop" & vbCrLf)
 						' CSng rounds every coordinate to single precision.
 						objstl.Write("            vertex  " & CSng(X3 - NC_x_sabun) & "  " & CSng(Y3 - NC_y_sabun) & "  " & CSng(Z3 - NC_z_sabun) & vbCrLf)
@@ -475,7 +475,7 @@ Partial Public Class Form1
 							X2 = SXC_R(CN, 1) * D_L
 							Y2 = SXC_R(CN, 2) * D_L
 							Z2 = SXC_R(CN, 3) * D_L
-							objstl.Write("    facet normal  " & CSng(H2(ii, 1) * D_L) & "  " & CSng(H2(ii, 2) * D_L) & "  " & CSng(H2(ii, 3) * D_L) & vbCrLf)
+							objstl.Write("    facet normal  " & CSng(-H2(ii, 1) * D_L) & "  " & CSng(-H2(ii, 2) * D_L) & "  " & CSng(-H2(ii, 3) * D_L) & vbCrLf)
 							objstl.Write("        outer loop" & vbCrLf)
 							objstl.Write("            vertex  " & CSng(X3 - NC_x_sabun) & "  " & CSng(Y3 - NC_y_sabun) & "  " & CSng(Z3 - NC_z_sabun) & vbCrLf)
 							objstl.Write("            vertex  " & CSng(X1 - NC_x_sabun) & "  " & CSng(Y1 - NC_y_sabun) & "  " & CSng(Z1 - NC_z_sabun) & vbCrLf)
