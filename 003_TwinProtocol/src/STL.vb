@@ -10,7 +10,11 @@ Public Class STL
 
         Else
             ' Non-numeric text makes CSng throw, and the dialog stays open.
-            STL_SIZE = CSng(TextBox1.Text)
+            Try
+                STL_SIZE = CSng(TextBox1.Text)
+            Catch ex As InvalidCastException
+                Return
+            End Try
             KAN10_EXIST = 0
             Me.Close()
 
@@ -29,5 +33,12 @@ Public Class STL
     Private Sub STL_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         KAN10_EXIST = 1
 
+    End Sub
+
+    Private Sub STL_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        If KAN10_EXIST = 1 Then
+            STL_SIZE = -1
+            KAN10_EXIST = 0
+        End If
     End Sub
 End Class
