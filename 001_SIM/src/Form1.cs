@@ -1,4 +1,3 @@
-using Microsoft.VisualBasic.CompilerServices;
 using Microsoft.VisualBasic;
 using System;
 using System.Diagnostics;
@@ -46,8 +45,7 @@ public partial class Form1
     public long Rnd2(long min, long max)
     {
         // 乱数の生成
-        var tmp = (long)Math.Round((double)(Conversion.Int(VBMath.Rnd() * ((max - min) + 1)) + min));
-        return tmp;
+        return (long)Math.Round(Conversion.Int(VBMath.Rnd() * ((max - min) + 1)) + min);
     }
 
     private void Button1_Click(object sender, EventArgs e)
@@ -63,50 +61,48 @@ public partial class Form1
         if (Information.UBound(Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName)) > 0 || Process.GetProcessesByName("mono-sgen").Any(p => p.Modules.Cast<ProcessModule>().Any(m => m.ModuleName == typeof(Form1).Assembly.ManifestModule.Name)))
         {
             Message = this.Text + "はすでに動作中です。";
-            var argButtons = Microsoft.VisualBasic.MsgBoxStyle.Information;
-            Interaction.MsgBox(Message, argButtons);
+            Interaction.MsgBox(Message, Microsoft.VisualBasic.MsgBoxStyle.Information);
             My.MyProject.EndApp();
             return;
         }
 
         this.Button1.Text = "インストール中";
         this.Button1.Enabled = false;
-        object fPath;
+        Uri fPath;
         fPath = new Uri(Application.StartupPath + Path.DirectorySeparatorChar);
         fPath = new Uri(@"C:\結晶SIM");
-        if (Directory.Exists(Conversions.ToString(NewLateBinding.LateGet(fPath, null, "LocalPath", new object[] { }, null, null, null))))
+        if (Directory.Exists(fPath.LocalPath))
         {
             // 以前の「C:\結晶SIM」があるとき
-            object tnx;
+            string tnx;
             string yy, mm, dd, aa;
             tnx = Strings.Format(DateAndTime.Now, "G");
             // The "G" format gives a date like yyyy/MM/dd h:mm:ss. A colon at position 13 means a
             // one-digit hour, so a '0' is inserted after position 11 to make the fixed positions
             // below line up.
-            if ((Strings.InStr(Conversions.ToString(tnx), ":", CompareMethod.Binary) == 13))
+            if ((Strings.InStr(tnx, ":", CompareMethod.Binary) == 13))
             {
                 // 時間が9:00形式になったとき
-                tnx = Strings.Left(Conversions.ToString(tnx), 11) + '0' + Strings.Mid(Conversions.ToString(tnx), 12);
+                tnx = Strings.Left(tnx, 11) + '0' + Strings.Mid(tnx, 12);
             }
 
             // After padding, the fields sit at fixed positions: year 1-4, month 6-7, day 9-10,
             // hour 12-13, minute 15-16, second 18-19. They join into a 14-character yyyyMMddhhmmss
             // suffix.
-            yy = Strings.Left(Conversions.ToString(tnx), 4);
-            mm = Strings.Mid(Conversions.ToString(tnx), 6, 2);
-            dd = Strings.Mid(Conversions.ToString(tnx), 9, 2);
-            aa = Strings.Mid(Conversions.ToString(tnx), 12, 2);
-            aa = aa + Strings.Mid(Conversions.ToString(tnx), 15, 2);
-            aa = aa + Strings.Mid(Conversions.ToString(tnx), 18, 2);
+            yy = Strings.Left(tnx, 4);
+            mm = Strings.Mid(tnx, 6, 2);
+            dd = Strings.Mid(tnx, 9, 2);
+            aa = Strings.Mid(tnx, 12, 2);
+            aa = aa + Strings.Mid(tnx, 15, 2);
+            aa = aa + Strings.Mid(tnx, 18, 2);
             tnx = yy + mm + dd + aa;
             Message = "以前の「C:\\結晶SIM」ホルダが残っています。" + "\r\n" + "ホルダ名を「C:\\結晶SIM_" + tnx + "」に変更します。" + "\r\n" + "\r\n" + "不要ならば「C:\\結晶SIM_" + tnx + "」をホルダごと削除してください。" + "\r\n";
-            var argButtons1 = Microsoft.VisualBasic.MsgBoxStyle.OkOnly;
-            Interaction.MsgBox(Message, argButtons1);
+            Interaction.MsgBox(Message, Microsoft.VisualBasic.MsgBoxStyle.OkOnly);
             // folder名をC:\結晶SIM_yyyymmddhhmmssに変更する
-            My.MyProject.Computer.FileSystem.MoveDirectory("C:\\結晶SIM", Conversions.ToString("C:\\結晶SIM_" + tnx), Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing);
+            My.MyProject.Computer.FileSystem.MoveDirectory("C:\\結晶SIM", "C:\\結晶SIM_" + tnx, Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing);
         }
         // 格納先フォルダを作る
-        Directory.CreateDirectory(Conversions.ToString(NewLateBinding.LateGet(fPath, null, "LocalPath", new object[] { }, null, null, null)));
+        Directory.CreateDirectory(fPath.LocalPath);
         // Makes sure the source path ends with one separator, whether or not StartupPath already
         // has one, such as a drive root.
         if (Strings.Right(Application.StartupPath, 1) == Path.DirectorySeparatorChar.ToString())
@@ -118,7 +114,7 @@ public partial class Form1
             EXE_Folder = Application.StartupPath + Path.DirectorySeparatorChar;
         }
 
-        cntfile = Directory.GetFiles(Conversions.ToString(EXE_Folder), "*", System.IO.SearchOption.AllDirectories);
+        cntfile = Directory.GetFiles(EXE_Folder, "*", System.IO.SearchOption.AllDirectories);
         ListBox1.Items.AddRange(cntfile);
         remcnt = 0;
         // ProgressBarの最大値を取得する
@@ -132,29 +128,25 @@ public partial class Form1
         Application.DoEvents();
 
         // COPY先にすでにファイルがあったら、上書きする
-        CopyDirectory(Conversions.ToString(EXE_Folder), "C:\\結晶SIM");
+        CopyDirectory(EXE_Folder, "C:\\結晶SIM");
 
         // stop_flg is set only by Cancel, so the shortcut is made only after an uninterrupted
         // copy.
         if ((stop_flg == 1))
         {
             Message = "コピーを中断しました" + "\r\n";
-            var argButtons2 = Microsoft.VisualBasic.MsgBoxStyle.OkOnly;
-            Interaction.MsgBox(Message, argButtons2);
+            Interaction.MsgBox(Message, Microsoft.VisualBasic.MsgBoxStyle.OkOnly);
             My.MyProject.EndApp();
             return;
         }
         else
         {
             Message = "コピーが終了しました。続いて、" + "\r\n" + "デスクトップにショートカットアイコンを作成します。" + "\r\n";
-            var argButtons3 = Microsoft.VisualBasic.MsgBoxStyle.OkOnly;
-            Interaction.MsgBox(Message, argButtons3);
+            Interaction.MsgBox(Message, Microsoft.VisualBasic.MsgBoxStyle.OkOnly);
             string shortcutPath;
-            string targetPath;
             WshShellClass wsh;
             IWshShortcut shortcut;
             shortcutPath = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "QuartzVS.exe.lnk");
-            targetPath = "C:\\結晶SIM\\QuartzVS.exe";
             wsh = new WshShellClass();
             shortcut = (IWshShortcut)wsh.CreateShortcut(shortcutPath);
             shortcut.TargetPath = "C:\\結晶SIM\\QuartzVS.exe";
@@ -165,8 +157,7 @@ public partial class Form1
         }
 
         Message = "結晶SIMのインストールが終了しました。";
-        var argButtons4 = Microsoft.VisualBasic.MsgBoxStyle.OkOnly;
-        Interaction.MsgBox(Message, argButtons4);
+        Interaction.MsgBox(Message, Microsoft.VisualBasic.MsgBoxStyle.OkOnly);
         My.MyProject.EndApp();
     }
 
@@ -188,7 +179,7 @@ public partial class Form1
     /// </summary>
     public static void CopyDirectory(string sourceDirName, string destDirName)
     {
-        object fList;
+        string[] fList;
         if (!Directory.Exists(destDirName))
         {
             // サブフォルダを作る
@@ -209,7 +200,7 @@ public partial class Form1
         fList = Directory.GetFiles(sourceDirName);
 
         // Cancel is checked before each file. Files already copied stay in place.
-        foreach (string f in (string[])fList)
+        foreach (string f in fList)
         {
             // 一時中断
             if (My.MyProject.Forms.Form1.stop_flg == 1)
@@ -220,13 +211,13 @@ public partial class Form1
             My.MyProject.Forms.Form1.TextBox1.Text = Strings.Mid(f, Strings.InStrRev(f, Path.DirectorySeparatorChar.ToString()) + 1);
             // バイナリファイルは文字化けするので、中身には手をつけずにcopy。
             File.Copy(f, destDirName + System.IO.Path.GetFileName(f), true);
-            object cpy_flnm;
+            string cpy_flnm;
             cpy_flnm = destDirName + System.IO.Path.GetFileName(f);
             // ReadOnly is cleared only when the attributes are exactly ReadOnly plus Archive. XOR
             // removes the bit because it is known to be set.
-            if (File.GetAttributes(Conversions.ToString(cpy_flnm)) == (System.IO.FileAttributes.ReadOnly | System.IO.FileAttributes.Archive))
+            if (File.GetAttributes(cpy_flnm) == (System.IO.FileAttributes.ReadOnly | System.IO.FileAttributes.Archive))
             {
-                File.SetAttributes(Conversions.ToString(cpy_flnm), File.GetAttributes(Conversions.ToString(cpy_flnm)) ^ System.IO.FileAttributes.ReadOnly);
+                File.SetAttributes(cpy_flnm, File.GetAttributes(cpy_flnm) ^ System.IO.FileAttributes.ReadOnly);
             }
 
             My.MyProject.Forms.Form1.remcnt = My.MyProject.Forms.Form1.remcnt + 1;
@@ -240,7 +231,7 @@ public partial class Form1
         tboyList = Directory.GetDirectories(sourceDirName);
 
         // 再帰でサブフォルダをコピー
-        foreach (string f in (string[])tboyList)
+        foreach (string f in tboyList)
         {
             // 一時中断
             if (My.MyProject.Forms.Form1.stop_flg == 1)
