@@ -13,7 +13,7 @@ Partial Public Class Form1
     Public Sub Make_Twin(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim Tmp_Path$ = ""
         Dim z, FN$
-        Dim X, Y, X_, Y_, i_Renamed&, j, n
+        Dim X, Y, X_, Y_, i&, j, n
 
         FDN = ""
         ' Adds a trailing backslash only when it is missing, so the file name can be appended
@@ -38,8 +38,8 @@ Partial Public Class Form1
             SFD1.InitialDirectory = z
         Else
             SFD1.InitialDirectory = Tmp_Path
-            i_Renamed = InStrRev(Tmp_Path, IO.Path.DirectorySeparatorChar)
-            FN = Mid(Tmp_Path, i_Renamed + 1)
+            i = InStrRev(Tmp_Path, IO.Path.DirectorySeparatorChar)
+            FN = Mid(Tmp_Path, i + 1)
             SFD1.FileName = FN
         End If
         SFD1.Filter = "STL files (*.stl)|*.stl"
@@ -62,17 +62,17 @@ Partial Public Class Form1
             ' The extension check ignores case, so "a.STL" is kept and "a" becomes "a.stl".
             If UCase(Microsoft.VisualBasic.Right(FDN, 4)) <> ".STL" Then FDN = FDN + ".stl"
 
-            i_Renamed = InStrRev(FDN, IO.Path.DirectorySeparatorChar)
-            Text = "Twin Protocol(" + Mid(FDN, i_Renamed + 1) + ")"
+            i = InStrRev(FDN, IO.Path.DirectorySeparatorChar)
+            Text = "Twin Protocol(" + Mid(FDN, i + 1) + ")"
 
-            Tmp_Path = Microsoft.VisualBasic.Left(FDN, i_Renamed)
+            Tmp_Path = Microsoft.VisualBasic.Left(FDN, i)
             ' The folder is remembered before the mesh is exported.
             Dim s As New StreamWriter(ppp, False, System.Text.Encoding.GetEncoding(932))
             s.Write(Tmp_Path + vbCrLf)
             s.Close()
 
-            For i_Renamed = 1 To NP '  柱の数
-                n = NOL(i_Renamed, 1)    '  i番目の
+            For i = 1 To NP '  柱の数
+                n = NOL(i, 1)    '  i番目の
                 X = L1(n)   '  X値を求める
                 Y = L2(n)
                 Dim x1 As Double = SXC(X, 1)
@@ -87,7 +87,7 @@ Partial Public Class Form1
                 ' product is taken. If no edge matches, this row keeps whatever H1 and H2 held
                 ' before.
                 For j = 2 To 3
-                    n = NOL(i_Renamed, j)    '  i番目の
+                    n = NOL(i, j)    '  i番目の
                     X_ = L1(n)   '  X値を求める
                     Y_ = L2(n)
                     Dim x1_ As Double = SXC(X_, 1)
@@ -97,36 +97,36 @@ Partial Public Class Form1
                     Dim y2_ As Double = SXC(Y_, 2)
                     Dim z2_ As Double = SXC(Y_, 3)
                     If X = X_ Then
-                        H1(i_Renamed, 1) = x1
-                        H1(i_Renamed, 2) = y1
-                        H1(i_Renamed, 3) = z1
-                        H2(i_Renamed, 1) = (y2 - y1) * (z2_ - z1_) - (z2 - z1) * (y2_ - y1_)
-                        H2(i_Renamed, 2) = (z2 - z1) * (x2_ - x1_) - (x2 - x1) * (z2_ - z1_)
-                        H2(i_Renamed, 3) = (x2 - x1) * (y2_ - y1_) - (y2 - y1) * (x2_ - x1_)
+                        H1(i, 1) = x1
+                        H1(i, 2) = y1
+                        H1(i, 3) = z1
+                        H2(i, 1) = (y2 - y1) * (z2_ - z1_) - (z2 - z1) * (y2_ - y1_)
+                        H2(i, 2) = (z2 - z1) * (x2_ - x1_) - (x2 - x1) * (z2_ - z1_)
+                        H2(i, 3) = (x2 - x1) * (y2_ - y1_) - (y2 - y1) * (x2_ - x1_)
                         Exit For
                     ElseIf Y = X_ Then
-                        H1(i_Renamed, 1) = x2
-                        H1(i_Renamed, 2) = y2
-                        H1(i_Renamed, 3) = z2
-                        H2(i_Renamed, 1) = (y1 - y2) * (z2_ - z1_) - (z1 - z2) * (y2_ - y1_)
-                        H2(i_Renamed, 2) = (z1 - z2) * (x2_ - x1_) - (x1 - x2) * (z2_ - z1_)
-                        H2(i_Renamed, 3) = (x1 - x2) * (y2_ - y1_) - (y1 - y2) * (x2_ - x1_)
+                        H1(i, 1) = x2
+                        H1(i, 2) = y2
+                        H1(i, 3) = z2
+                        H2(i, 1) = (y1 - y2) * (z2_ - z1_) - (z1 - z2) * (y2_ - y1_)
+                        H2(i, 2) = (z1 - z2) * (x2_ - x1_) - (x1 - x2) * (z2_ - z1_)
+                        H2(i, 3) = (x1 - x2) * (y2_ - y1_) - (y1 - y2) * (x2_ - x1_)
                         Exit For
                     ElseIf X = Y_ Then
-                        H1(i_Renamed, 1) = x1   '  始点を入れる
-                        H1(i_Renamed, 2) = y1
-                        H1(i_Renamed, 3) = z1
-                        H2(i_Renamed, 1) = (y2 - y1) * (z1_ - z2_) - (z2 - z1) * (y1_ - y2_)
-                        H2(i_Renamed, 2) = (z2 - z1) * (x1_ - x2_) - (x2 - x1) * (z1_ - z2_)
-                        H2(i_Renamed, 3) = (x2 - x1) * (y1_ - y2_) - (y2 - y1) * (x1_ - x2_)
+                        H1(i, 1) = x1   '  始点を入れる
+                        H1(i, 2) = y1
+                        H1(i, 3) = z1
+                        H2(i, 1) = (y2 - y1) * (z1_ - z2_) - (z2 - z1) * (y1_ - y2_)
+                        H2(i, 2) = (z2 - z1) * (x1_ - x2_) - (x2 - x1) * (z1_ - z2_)
+                        H2(i, 3) = (x2 - x1) * (y1_ - y2_) - (y2 - y1) * (x1_ - x2_)
                         Exit For
                     ElseIf Y = Y_ Then
-                        H1(i_Renamed, 1) = x2
-                        H1(i_Renamed, 2) = y2
-                        H1(i_Renamed, 3) = z2
-                        H2(i_Renamed, 1) = (y1 - y2) * (z1_ - z2_) - (z1 - z2) * (y1_ - y2_)
-                        H2(i_Renamed, 2) = (z1 - z2) * (x1_ - x2_) - (x1 - x2) * (z1_ - z2_)
-                        H2(i_Renamed, 3) = (x1 - x2) * (y1_ - y2_) - (y1 - y2) * (x1_ - x2_)
+                        H1(i, 1) = x2
+                        H1(i, 2) = y2
+                        H1(i, 3) = z2
+                        H2(i, 1) = (y1 - y2) * (z1_ - z2_) - (z1 - z2) * (y1_ - y2_)
+                        H2(i, 2) = (z1 - z2) * (x1_ - x2_) - (x1 - x2) * (z1_ - z2_)
+                        H2(i, 3) = (x1 - x2) * (y1_ - y2_) - (y1 - y2) * (x1_ - x2_)
                         Exit For
                     End If
                 Next j
@@ -134,30 +134,30 @@ Partial Public Class Form1
                 ' Scales the normal to length 100, for example (0,0,300) gives L=3 and (0,0,100).
                 ' Shorter normals, including zero ones, are left unscaled, which also avoids
                 ' dividing by zero.
-                L = Math.Sqrt((H2(i_Renamed, 1) ^ 2) + (H2(i_Renamed, 2) ^ 2) + (H2(i_Renamed, 3) ^ 2)) / 100
+                L = Math.Sqrt((H2(i, 1) ^ 2) + (H2(i, 2) ^ 2) + (H2(i, 3) ^ 2)) / 100
                 If L < 1 Then L = 1
-                H2(i_Renamed, 1) /= L
-                H2(i_Renamed, 2) /= L
-                H2(i_Renamed, 3) /= L
+                H2(i, 1) /= L
+                H2(i, 2) /= L
+                H2(i, 3) /= L
 
                 ' Flips the normal when H1+H2 lies nearer the origin than H1-H2, so it points away
                 ' from the origin. For example, H1=(0,0,10) and H2=(0,0,-100) give 8100 < 12100,
                 ' so it is flipped.
-                Len_Max = (H1(i_Renamed, 1) + H2(i_Renamed, 1)) ^ 2 + (H1(i_Renamed, 2) + H2(i_Renamed, 2)) ^ 2 + (H1(i_Renamed, 3) + H2(i_Renamed, 3)) ^ 2
-                Len_Min = (H1(i_Renamed, 1) - H2(i_Renamed, 1)) ^ 2 + (H1(i_Renamed, 2) - H2(i_Renamed, 2)) ^ 2 + (H1(i_Renamed, 3) - H2(i_Renamed, 3)) ^ 2
+                Len_Max = (H1(i, 1) + H2(i, 1)) ^ 2 + (H1(i, 2) + H2(i, 2)) ^ 2 + (H1(i, 3) + H2(i, 3)) ^ 2
+                Len_Min = (H1(i, 1) - H2(i, 1)) ^ 2 + (H1(i, 2) - H2(i, 2)) ^ 2 + (H1(i, 3) - H2(i, 3)) ^ 2
 
                 If Len_Max < Len_Min Then
-                    H2(i_Renamed, 3) = -H2(i_Renamed, 3)
-                    H2(i_Renamed, 2) = -H2(i_Renamed, 2)
-                    H2(i_Renamed, 1) = -H2(i_Renamed, 1)
+                    H2(i, 3) = -H2(i, 3)
+                    H2(i, 2) = -H2(i, 2)
+                    H2(i, 1) = -H2(i, 1)
                 End If
-            Next i_Renamed
+            Next i
 
             Dim STL_Max_Y, STL_Max_X, STL_MAX_Z, STL_MAX_Max, Rate
             STL_Max_X = -1 : STL_Max_Y = -1 : STL_MAX_Z = -1
-            For i_Renamed = 1 To NP
+            For i = 1 To NP
                 For j = 1 To 3
-                    n = NOL(i_Renamed, j)    '  i番目の
+                    n = NOL(i, j)    '  i番目の
                     X = L1(n)   '  X値を求める
                     Y = L2(n)
                     Dim x1 As Double = SXC(X, 1)
@@ -173,7 +173,7 @@ Partial Public Class Form1
                     If z1 > STL_MAX_Z Then STL_MAX_Z = z1
                     If z2 > STL_MAX_Z Then STL_MAX_Z = z2
                 Next j
-            Next i_Renamed
+            Next i
 
             If STL_Max_X > STL_Max_Y Then STL_MAX_Max = STL_Max_X Else STL_MAX_Max = STL_Max_Y
             If STL_MAX_Max < STL_MAX_Z Then STL_MAX_Max = STL_MAX_Z
@@ -181,15 +181,15 @@ Partial Public Class Form1
             ' gives 0.1, so a normal of length 100 is written as length 10.
             Rate = 20 / STL_MAX_Max
             Wr = New StreamWriter(FDN, False, System.Text.Encoding.GetEncoding(932))
-            i_Renamed = InStrRev(FDN, IO.Path.DirectorySeparatorChar)
+            i = InStrRev(FDN, IO.Path.DirectorySeparatorChar)
             Wr.Write("solid stl data" + vbCrLf)
             Me.Enabled = False
             Try
-            For i_Renamed = 1 To NP
+            For i = 1 To NP
                 ' Keeps the form responsive and shows progress during long exports.
                 Application.DoEvents()
-                TextBox27.Text = i_Renamed
-                n = NOL(i_Renamed, 1)  '  始点を求める
+                TextBox27.Text = i
+                n = NOL(i, 1)  '  始点を求める
                 X = L1(n)
                 Y = L2(n)
                 Dim x1 As Double = SXC(X, 1)
@@ -198,7 +198,7 @@ Partial Public Class Form1
                 Dim x2 As Double = SXC(Y, 1)
                 Dim y2 As Double = SXC(Y, 2)
                 Dim z2 As Double = SXC(Y, 3)
-                n = NOL(i_Renamed, 2)  '  終点を求める
+                n = NOL(i, 2)  '  終点を求める
                 X = L1(n)
                 Y = L2(n)
 
@@ -260,13 +260,13 @@ Partial Public Class Form1
                     z3 = Format(z3 / a, "0.0")
                 End If
 
-                Wr.Write("    facet normal  " + CStr(CSng(H2(i_Renamed, 1) * Rate)) + "  " + CStr(CSng(H2(i_Renamed, 2) * Rate)) + "  " + CStr(CSng(H2(i_Renamed, 3) * Rate)) + vbCrLf)
+                Wr.Write("    facet normal  " + CStr(CSng(H2(i, 1) * Rate)) + "  " + CStr(CSng(H2(i, 2) * Rate)) + "  " + CStr(CSng(H2(i, 3) * Rate)) + vbCrLf)
                 Wr.Write("        outer loop" + vbCrLf)
                 Wr.Write("            vertex  " + CStr(x1) + "  " + CStr(y1) + "  " + CStr(z1) + vbCrLf)
                 ' Facets in the second half are written with vertices 2 and 3 swapped, which
                 ' reverses their winding. NP / 2 is a fractional division, so with NP=5 rows 3 to
                 ' 5 are swapped.
-                If i_Renamed > (NP / 2) Then
+                If i > (NP / 2) Then
                     Wr.Write("            vertex  " + CStr(x3) + "  " + CStr(y3) + "  " + CStr(z3) + vbCrLf)
                     Wr.Write("            vertex  " + CStr(x2) + "  " + CStr(y2) + "  " + CStr(z2) + vbCrLf)
                 Else
@@ -275,7 +275,7 @@ Partial Public Class Form1
                 End If
                 Wr.Write("        endloop" + vbCrLf)
                 Wr.Write("    endfacet" + vbCrLf)
-            Next i_Renamed
+            Next i
             Finally
                 Me.Enabled = True
             End Try
