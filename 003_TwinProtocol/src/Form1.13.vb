@@ -443,22 +443,22 @@ skip_k0331:
 
         ' Only text that is an integer vertex index within XC is shown. Coordinates come from XC rather than
         ' SXC and are shown to three decimals.
-        If Integer.TryParse(TextBox2.Text, x1a) AndAlso x1a >= 0 AndAlso x1a <= XC.GetUpperBound(0) Then
-            a = x1a
+        If IsNode(TextBox2) Then
+            a = CInt(TextBox2.Text)
             TextBox8.Text = VB.Format(XC(a, 1), "0.000")
             TextBox14.Text = VB.Format(XC(a, 2), "0.000")
             TextBox20.Text = VB.Format(XC(a, 3), "0.000")
         End If
 
-        If Integer.TryParse(TextBox3.Text, x1a) AndAlso x1a >= 0 AndAlso x1a <= XC.GetUpperBound(0) Then
-            a = x1a
+        If IsNode(TextBox3) Then
+            a = CInt(TextBox3.Text)
             TextBox9.Text = VB.Format(XC(a, 1), "0.000")
             TextBox15.Text = VB.Format(XC(a, 2), "0.000")
             TextBox21.Text = VB.Format(XC(a, 3), "0.000")
         End If
 
-        If Integer.TryParse(TextBox4.Text, x1a) AndAlso x1a >= 0 AndAlso x1a <= XC.GetUpperBound(0) Then
-            a = x1a
+        If IsNode(TextBox4) Then
+            a = CInt(TextBox4.Text)
             TextBox10.Text = VB.Format(XC(a, 1), "0.000")
             TextBox16.Text = VB.Format(XC(a, 2), "0.000")
             TextBox22.Text = VB.Format(XC(a, 3), "0.000")
@@ -467,5 +467,10 @@ skip_k0331:
 
     End Sub
 
+    ''' <summary>True when the box holds a whole number that indexes XC (and SXC).</summary>
+    Private Function IsNode(ByVal box As TextBox) As Boolean
+        Dim n As Integer
+        Return Integer.TryParse(box.Text, n) AndAlso n >= 0 AndAlso n <= XC.GetUpperBound(0)
+    End Function
 
 End Class

@@ -201,17 +201,17 @@ Partial Public Class Form1
         Dim RedPen As New Pen(Color.Red, 2)
         Dim BluePen As New Pen(Color.Blue, 2)
 
-        If IsNumeric(TextBox2.Text) Then
+        If IsNode(TextBox2) Then
             ' The text box holds the node number, which is used again to index SXC.
             I1 = CInt(SXC(TextBox2.Text, 1)) : I2 = CInt(SXC(TextBox2.Text, 2))
             ' The 10 by 10 box is offset by 5 so the circle is centred on the node.
             g.DrawEllipse(RedPen, C_X + I1 - 5, C_Y + I2 - 5, 10!, 10)
         End If
-        If IsNumeric(TextBox3.Text) Then
+        If IsNode(TextBox3) Then
             I1 = CInt(SXC(TextBox3.Text, 1)) : I2 = CInt(SXC(TextBox3.Text, 2))
             g.DrawEllipse(RedPen, C_X + I1 - 5, C_Y + I2 - 5, 10!, 10)
         End If
-        If IsNumeric(TextBox4.Text) Then
+        If IsNode(TextBox4) Then
             I1 = CInt(SXC(TextBox4.Text, 1)) : I2 = CInt(SXC(TextBox4.Text, 2))
             g.DrawEllipse(RedPen, C_X + I1 - 5, C_Y + I2 - 5, 10!, 10)
         End If
@@ -222,7 +222,7 @@ Partial Public Class Form1
         pic0.Image = bmp : pic0.Refresh()
         ' The boxes are never cleared here, so once all three are filled every further click runs
         ' NPSearch again.
-        If IsNumeric(TextBox2.Text) And IsNumeric(TextBox3.Text) And IsNumeric(TextBox4.Text) Then Call NPSearch()
+        If IsNode(TextBox2) And IsNode(TextBox3) And IsNode(TextBox4) Then Call NPSearch()
     End Sub
 
 End Class
