@@ -63,7 +63,7 @@ Public Class D0Gr
                 GR_H(CNT) = Abs(IHP(J, 1))
                 GR_K(CNT) = Abs(IHP(J, 2))
                 GR_L(CNT) = Abs(IHP(J, 3))
-            ElseIf J > 2 Then
+            Else
                 ' Inside a named group, an index whose absolute value differs between faces
                 ' becomes "*". That stops hkl being written for new faces and keeps the axis
                 ' buttons from touching the group on that axis.
@@ -958,9 +958,9 @@ Public Class D0Gr
     End Sub
 
     Private Sub VScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles VScrollBar1.Scroll
-        ' Shows the group at the bar position without copying the boxes back; saving is left to
-        ' ValueChanged.
-        C_GR = VScrollBar1.Value
+        ' Scroll comes before the bar's value moves, so ValueChanged first saves the boxes into the
+        ' group still shown, then the group at the bar position is shown.
+        VScrollBar1_ValueChanged(sender, e)
 
         TextBox9.Text = C_GR & " / " & GR_SUM
 

@@ -52,6 +52,11 @@ Public Class D0GrSokukakuTests
                      d.Button1.PerformClick()
                      Assert.Equal({0.5!, 1.0!, 0.2!, 0.2!}, {GR(6), GR(12), GR(13), GR(18)})
                      Assert.Equal({"0.2", "18", "z"}, {KAN1.TextBox14.Text, KAN1.TextBox24.Text, KAN1.TextBox17.Text})
+                     ' A box edit is kept when the bar is clicked: Scroll comes first, then the value moves.
+                     d.TextBox3.Text = "0.3"
+                     GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.VScrollBar1, {New ScrollEventArgs(ScrollEventType.SmallDecrement, 2)})
+                     d.VScrollBar1.Value = 2
+                     Assert.Equal({"r", "0.3"}, {d.TextBox5.Text, GR_GR(3).ToString()})
                      ' Growth time, draw, and the 3D <-> net toggle.
                      d.HScrollBar1.Value = 50
                      Assert.Equal({50, 10, 109}, {GROUP_TIME, d.HScrollBar1.Minimum, d.HScrollBar1.Maximum})
@@ -159,6 +164,11 @@ Public Class D0GrSokukakuTests
                      Assert.Equal({"1", "*", "0"}, {GR_H(3), GR_K(3), GR_L(3)})
                      Assert.Equal({2.0!, 0.2!, 5.0!, 0.5!}, {GR_D0(1), GR_GR(1), GR_D0(3), GR_GR(3)})
                  End Sub)
+        ' The same rule holds when the named group starts at face 1.
+        NP = 2
+        NP_NAME(1) = "q" : NP_NAME(2) = "q"
+        IHP(2, 2) = 1
+        WithD0Gr(Sub(d) Assert.Equal({"1", "*", "0"}, {GR_H(1), GR_K(1), GR_L(1)}))
         ' Deleting keeps the faces that have edges, in their order, with their data.
         Dim tmp As String = Path.Combine(Path.GetTempPath(), "d0gr_hidden.txt")
         File.WriteAllLines(tmp, {"TITLE = hidden", "CLASS = ""m3m""", "a = 1", "b = 1", "c = 1", "α = 90", "β = 90", "γ = 90",
