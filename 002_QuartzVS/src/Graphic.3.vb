@@ -468,8 +468,11 @@ Partial Public Class Graphic
 
             UNFOLD_BUSY = 1
 
-            If DEMO_PQ = 0 Then PictureBox1.Image.Dispose()
-            PictureBox1.Image = New Bitmap(PictureBox1.ClientSize.Width, PictureBox1.ClientSize.Height)
+            ' A GIF is drawn into the image itself, so that image stays.
+            If GIF_SW = 0 Then
+                If DEMO_PQ = 0 And PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
+                PictureBox1.Image = New Bitmap(PictureBox1.ClientSize.Width, PictureBox1.ClientSize.Height)
+            End If
             SUB_UNFOLD(MyGraphics)
 
             UNFOLD_BUSY = 0

@@ -108,8 +108,16 @@ Public Class ContorolTests
         ' Unfolded net of the cube: six faces.
         UNFOLD_MODE = 1
         KAN3.display()
+        Dim net As New Drawing.Bitmap(New IO.MemoryStream(Gif("net.gif")))   ' and saved as a GIF
         UNFOLD_MODE = 0
         Assert.Equal(6, UNFOLD_DRAW_NO_MAX)
+        Dim colours As New Collections.Generic.HashSet(Of Drawing.Color)
+        For x As Integer = 0 To net.Width - 1
+            For y As Integer = 0 To net.Height - 1
+                colours.Add(net.GetPixel(x, y))
+            Next
+        Next
+        Assert.True(colours.Count > 1)
         ' Quartz: the growth runs from Start 10 to End 100 by 10 and all 18 faces show.
         Load("quartz.txt")
         Assert.Equal(10, NGC)
