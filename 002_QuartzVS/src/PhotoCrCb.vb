@@ -5,7 +5,7 @@ Public Class PhotoCrCb
         KAN9 = Me
         KAN9_EXIST = 1
         ' A blank bitmap keeps PictureBox1.Image from being Nothing before a photo is opened,
-        ' since the mouse handlers copy it.
+        ' since the mouse handlers read it.
         PictureBox1.Image = New Bitmap(PictureBox1.ClientSize.Width, PictureBox1.ClientSize.Height)
     End Sub
     Private Sub PhotoCrCb_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
@@ -53,6 +53,9 @@ Public Class PhotoCrCb
         If TextBox7.Text <> "" Then
             Dim v2 As Object
             Dim v3 As Object
+            ' Text that is not a number, like values outside -127..127 below, leaves this dialog
+            ' open and sends nothing.
+            If Not IsNumeric(TextBox7.Text) Or Not IsNumeric(TextBox8.Text) Then Exit Sub
             v2 = CInt(TextBox7.Text)
             v3 = CInt(TextBox8.Text)
             ' Values outside -127..127 leave this dialog open and send nothing to KAN8.
@@ -74,7 +77,7 @@ Public Class PhotoCrCb
             ' outside the bitmap. The handler then jumps to L0, so that mouse position is ignored
             ' and the fields keep their old values.
             On Error GoTo L0
-            Dim bmp2 As New Bitmap(PictureBox1.Image)
+            Dim bmp2 As Bitmap = PictureBox1.Image
             Dim x, y As Integer
             ' PictureBox1 stretches the image, so box coordinates are scaled to bitmap pixels with
             ' integer division. For example, a 640-pixel-wide photo in the 320-pixel box maps e.X
@@ -159,7 +162,7 @@ L0:
     ''' </summary>
     Private Sub PictureBox1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
         On Error GoTo L0
-        Dim bmp2 As New Bitmap(PictureBox1.Image)
+        Dim bmp2 As Bitmap = PictureBox1.Image
         Dim x, y As Integer
         x = e.X * bmp2.Width \ PictureBox1.ClientSize.Width
         y = e.Y * bmp2.Height \ PictureBox1.ClientSize.Height

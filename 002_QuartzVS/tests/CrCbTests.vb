@@ -76,6 +76,11 @@ Public Class CrCbTests
         Graphics.FromImage(bmp).Clear(Color.FromArgb(200, 100, 50))
         KAN9.PictureBox1.Image = bmp
         Handler(KAN9, "PictureBox1_MouseDown", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
+        Dim cb As String = KAN9.TextBox8.Text
+        KAN9.TextBox8.Text = ""                                     ' no Cb: nothing is sent
+        KAN9.Button2.PerformClick()
+        Assert.Equal(1, KAN9_EXIST)
+        KAN9.TextBox8.Text = cb
         KAN9.Button2.PerformClick()
         Assert.Equal(0, KAN9_EXIST)
         WaitTimer(KAN8.Timer1)
