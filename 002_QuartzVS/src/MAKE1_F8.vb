@@ -136,6 +136,14 @@ Partial Public Class Make_Cristal
         If FORM8_CHG = 1 And LOAD_APP_END = 0 Then
             KEY_OK = MsgBox("作成したデータを制御パネルに反映しますか？", MsgBoxStyle.Question + MsgBoxStyle.YesNo, Text)
         End If
+        ' A lattice box whose text before the first "-" is not a number (empty, or starting with
+        ' "-") has no value to copy, so nothing is copied.
+        If KEY_OK = 6 Then
+            For Each box As TextBox In {TextBox10, TextBox11, TextBox12, TextBox7, TextBox8, TextBox9}
+                If Not IsNumeric(Split(box.Text, "-")(0)) Then KEY_OK = 7
+            Next
+            If KEY_OK <> 6 Then MsgBox("格子定数が数字ではないため、制御パネルに反映しませんでした。", MsgBoxStyle.OkOnly, Text)
+        End If
         If KEY_OK = 6 Then
             ' The panel is detached from the loaded file, so its title and OPEN_FDN no longer name
             ' that file.
@@ -169,8 +177,7 @@ Partial Public Class Make_Cristal
             Next
 
 
-            ' Only the text before the first "-" is kept, so "4.913-5.405" stores 4.913. Empty
-            ' text, or text starting with "-", leaves an empty string and CSng throws.
+            ' Only the text before the first "-" is kept, so "4.913-5.405" stores 4.913.
             k = InStr(TextBox10.Text, "-")
             If k = 0 Then AD(1) = CSng(TextBox10.Text) Else AD(1) = CSng(Microsoft.VisualBasic.Left(TextBox10.Text, k - 1))
             k = InStr(TextBox11.Text, "-")

@@ -315,6 +315,15 @@ Public Class MakeCristalTests
         f.Close()                                                           ' close box, declining the copy
         Assert.Equal({"作成したデータを制御パネルに反映しますか？"}, Boxes.Seen)
         Assert.Equal("Topaz", KAN1.TextBox3.Text)
+
+        f = Open()                                                          ' an empty α: nothing is copied
+        Boxes.Seen.Clear()
+        Boxes.Answers.Enqueue(DialogResult.Yes)
+        f.TextBox14.Text = "changed"
+        f.TextBox7.Text = ""
+        f.Close()
+        Assert.Equal({"作成したデータを制御パネルに反映しますか？", "格子定数が数字ではないため、制御パネルに反映しませんでした。"}, Boxes.Seen)
+        Assert.Equal("Topaz", KAN1.TextBox3.Text)
     End Sub
 
 End Class
