@@ -445,8 +445,8 @@ Partial Public Class Form1
         ' Only the first dropped file is used.
         Dim fn As Object = fileName(0) & System.Environment.NewLine
 
-        ' InStrRev finds the last ".stl" anywhere in the name, so "a.stl.bak" also matches.
-        Dim ff As Object = InStrRev(fn, ".stl")
+        ' Only a name ending in ".stl", in any case, matches: the appended newline follows it.
+        Dim ff As Object = InStrRev(LCase(fn), ".stl" & System.Environment.NewLine)
 
         If fn <> "" And ff > 0 Then
 

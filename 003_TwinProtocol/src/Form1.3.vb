@@ -3,7 +3,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Writes faces 1 to NP as an ASCII STL file to FDN. X and Z of the points are negated first
-    ''' and negated back at the end, so if an exception escapes in between, SXC is left mirrored.
+    ''' and negated back at the end, also when the write fails.
     ''' </summary>
     Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
 

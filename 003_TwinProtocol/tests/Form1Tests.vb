@@ -48,6 +48,12 @@ Public Class Form1Tests
                 File.WriteAllText(txt, "x")
                 Drop(txt)
                 Assert.EndsWith("cube_bin.stl", FDN)
+                ' in any letter case, and not one named after it.
+                WriteAscii("cube.stl", Cube(2, 0))
+                Drop(WriteAscii("cube.stl.bak", Cube(5, 0)))
+                Assert.EndsWith("cube_bin.stl", FDN)
+                Drop(WriteAscii("CUBE2.STL", Cube(2, 0)))
+                Assert.Equal("Twin Protocol(CUBE2.STL)", f.Text)
             End Sub)
     End Sub
 
