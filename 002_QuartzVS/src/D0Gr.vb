@@ -986,15 +986,16 @@ Public Class D0Gr
         ' Saves the boxes into the group C_GR still points at, before C_GR moves. Reversing the
         ' order would write one group's edits into another. Skipped during load, so box text from
         ' before a reload is not written over the rebuilt groups.
+        ' As on closing, empty FROM, TO, D0 and Gr become 0 and empty indices "*".
         If FORM5_1ST = 0 And GR_SUM > 0 Then
             GR_NAME(C_GR) = TextBox5.Text
-            GR_FROM(C_GR) = TextBox1.Text
-            GR_TO(C_GR) = TextBox4.Text
-            GR_D0(C_GR) = TextBox2.Text
-            GR_GR(C_GR) = TextBox3.Text
-            GR_H(C_GR) = TextBox6.Text
-            GR_K(C_GR) = TextBox7.Text
-            GR_L(C_GR) = TextBox8.Text
+            If TextBox1.Text <> "" Then GR_FROM(C_GR) = TextBox1.Text Else GR_FROM(C_GR) = 0
+            If TextBox4.Text <> "" Then GR_TO(C_GR) = TextBox4.Text Else GR_TO(C_GR) = 0
+            If TextBox2.Text <> "" Then GR_D0(C_GR) = TextBox2.Text Else GR_D0(C_GR) = 0
+            If TextBox3.Text <> "" Then GR_GR(C_GR) = TextBox3.Text Else GR_GR(C_GR) = 0
+            If TextBox6.Text <> "" Then GR_H(C_GR) = TextBox6.Text Else GR_H(C_GR) = "*"
+            If TextBox7.Text <> "" Then GR_K(C_GR) = TextBox7.Text Else GR_K(C_GR) = "*"
+            If TextBox8.Text <> "" Then GR_L(C_GR) = TextBox8.Text Else GR_L(C_GR) = "*"
         End If
 
         C_GR = VScrollBar1.Value

@@ -52,11 +52,12 @@ Public Class D0GrSokukakuTests
                      d.Button1.PerformClick()
                      Assert.Equal({0.5!, 1.0!, 0.2!, 0.2!}, {GR(6), GR(12), GR(13), GR(18)})
                      Assert.Equal({"0.2", "18", "z"}, {KAN1.TextBox14.Text, KAN1.TextBox24.Text, KAN1.TextBox17.Text})
-                     ' A box edit is kept when the bar is clicked: Scroll comes first, then the value moves.
-                     d.TextBox3.Text = "0.3"
+                     ' Box edits are kept when the bar is clicked: Scroll comes first, then the value
+                     ' moves. An emptied D0 box counts as 0, as on closing.
+                     d.TextBox3.Text = "0.3" : d.TextBox2.Text = ""
                      GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.VScrollBar1, {New ScrollEventArgs(ScrollEventType.SmallDecrement, 2)})
                      d.VScrollBar1.Value = 2
-                     Assert.Equal({"r", "0.3"}, {d.TextBox5.Text, GR_GR(3).ToString()})
+                     Assert.Equal({"r", "0.3", "0"}, {d.TextBox5.Text, GR_GR(3).ToString(), GR_D0(3).ToString()})
                      ' Growth time, draw, and the 3D <-> net toggle.
                      d.HScrollBar1.Value = 50
                      Assert.Equal({50, 10, 109}, {GROUP_TIME, d.HScrollBar1.Minimum, d.HScrollBar1.Maximum})
