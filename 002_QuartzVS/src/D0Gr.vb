@@ -958,27 +958,9 @@ Public Class D0Gr
     End Sub
 
     Private Sub VScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles VScrollBar1.Scroll
-        ' Scroll comes before the bar's value moves, so ValueChanged first saves the boxes into the
-        ' group still shown, then the group at the bar position is shown.
+        ' Scroll comes before the bar's value moves, so ValueChanged saves the boxes into the
+        ' group still shown; the value change that follows then shows the group at the bar.
         VScrollBar1_ValueChanged(sender, e)
-
-        TextBox9.Text = C_GR & " / " & GR_SUM
-
-        TextBox5.Text = GR_NAME(C_GR)
-
-        TextBox1.Text = GR_FROM(C_GR)
-
-        TextBox4.Text = GR_TO(C_GR)
-
-        TextBox2.Text = Format(GR_D0(C_GR), "###0.0000")
-
-        TextBox3.Text = Format(GR_GR(C_GR), "###0.0000")
-
-        TextBox6.Text = GR_H(C_GR)
-
-        TextBox7.Text = GR_K(C_GR)
-
-        TextBox8.Text = GR_L(C_GR)
     End Sub
 
     Private Sub VScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScrollBar1.ValueChanged
